@@ -135,6 +135,8 @@ Namespace Frmプリント範囲
         Private mchk(2, 6) As CheckBox
         Private mblnInit As Boolean                 '画面側で値を入れている間はイベントを出さない
         Private mblnMaster As Boolean
+        Private mstrErrMsg As String = ""
+        Private mbtnSink As New Button With {.TabStop = False, .Bounds = New Rectangle(-20, -20, 1, 1)}  'キーを渡す前に入力欄から抜ける先
 
         Public Sub New()
             Font = New Font("MS UI Gothic", 12.0!)
@@ -145,7 +147,7 @@ Namespace Frmプリント範囲
             ClientSize = New Size(1014, 713)
             CntHP.SetBounds(0, 0, 1014, 101) : CntHP.TabStop = False
             CntFP.SetBounds(0, 614, 1014, 99) : CntFP.TabStop = False
-            Controls.Add(CntHP) : Controls.Add(CntFP)
+            Controls.Add(CntHP) : Controls.Add(CntFP) : Controls.Add(mbtnSink)
             Dim i, k As Integer
             For i = 1 To 23
                 mlblCap(i) = New Label With {.AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft}
@@ -226,6 +228,7 @@ Namespace Frmプリント範囲
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             If gobjCommDB IsNot Nothing Then glngIni担当者 = Val(gobjCommDB.Xml初期設定.Xml担当者)
             If Not mblnMaster AndAlso mcnnMate IsNot Nothing AndAlso mcnnMate.State = ConnectionState.Open Then subMaster_Get()
+            ClientSize = New Size(1014, 713)        '見出し（Text）が付いた後で合わせ直す
             subLayout()
             subEntry_Init()
             MyBase.OnLoad(e)
@@ -271,7 +274,7 @@ Namespace Frmプリント範囲
                 Next
                 mlblKara(i).SetBounds(d.mintPosX + 130 + intW, d.mintPosY, 30, 26)
                 mlblKara(i).Visible = mtxtT(i).Visible
-                mbtnSel(i).SetBounds(d.mintPosX + 130, d.mintPosY - 1, 64, 28)
+                mbtnSel(i).SetBounds(d.mintPosX + 130, d.mintPosY, 64, 26)
                 mlblNm(i).SetBounds(d.mintPosX + 200, d.mintPosY, ClientSize.Width - d.mintPosX - 220, 26)
                 mbtnSel(i).Visible = blnFree : mlblNm(i).Visible = blnFree
                 If blnFree Then lstTab.Add(mbtnSel(i))
@@ -373,7 +376,7 @@ Namespace Frmプリント範囲
                 Loop
                 rdr.Close()
             Catch ex As Exception
-                If gobjCommDB IsNot Nothing Then gobjCommDB.psbログ出力ERR(Name, strSQL & " " & ex.Message, Nothing)
+                If gobjCommDB IsNot Nothing Then gobjCommDB.psbログ出力ERR(Name, strSQL, ex)
             End Try
         End Sub
 
@@ -417,8 +420,9 @@ Namespace Frmプリント範囲
             CntFP.cntsubFP_Disp(5)
         End Sub
 
+        '入った時：案内（エラーの欄がある間はそのメッセージ）
         Private Sub subCtl_Enter(ByVal sender As Object, ByVal e As EventArgs)
-            subMsg(If(gudt項目Data(FncItem(sender)).mstrMemo1, "").Trim(" "c, "　"c))
+            subMsg(If(mblnERR_On, mstrErrMsg, If(gudt項目Data(FncItem(sender)).mstrMemo1, "").Trim(" "c, "　"c)))
             RaiseEvent Frmプリント範囲_Got(FncNo(sender))
         End Sub
 
@@ -428,10 +432,10 @@ Namespace Frmプリント範囲
             If txt IsNot Nothing Then
                 txt.BackColor = If(txt.NnsErrValue, Color.MistyRose, SystemColors.Window)
                 mblnERR_On = False
-                For i As Integer = 1 To 23
-                    mblnERR_On = mblnERR_On OrElse (mtxtF(i).Enabled AndAlso mtxtF(i).NnsErrValue) OrElse (mtxtT(i).Enabled AndAlso mtxtT(i).NnsErrValue)
+                For Each t As NnsTextBox.NnsTextBox In mtxtF.Concat(mtxtT)
+                    If t IsNot Nothing AndAlso t.Enabled AndAlso t.NnsErrValue Then mblnERR_On = True : mstrErrMsg = t.NnsMsg
                 Next
-                If txt.NnsErrValue Then subMsg(txt.NnsMsg)
+                If mblnERR_On Then subMsg(mstrErrMsg)
             End If
             RaiseEvent Frmプリント範囲_Lost(FncNo(sender))
         End Sub
@@ -469,6 +473,7 @@ Namespace Frmプリント範囲
                 CntFP.cntsubFP_Disp(2)
             ElseIf e.KeyCode >= Keys.F1 AndAlso e.KeyCode <= Keys.F12 Then
                 e.Handled = True : e.SuppressKeyPress = True
+                CntFP.cntsubFP_Disp(If(e.Shift, 2, 1))        'Shift を離したのが別の画面だった時も合わせる
                 CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
             ElseIf e.KeyCode = Keys.Enter AndAlso (TypeOf ActiveControl Is RadioButton OrElse TypeOf ActiveControl Is CheckBox) Then
                 e.Handled = True : e.SuppressKeyPress = True
@@ -492,10 +497,10 @@ Namespace Frmプリント範囲
                 Case Else
                     '入力中の欄は抜けて検査してから渡す
                     Dim ctl As Control = ActiveControl
-                    If e <> 1 AndAlso TypeOf ctl Is NnsTextBox.NnsTextBox Then ActiveControl = Nothing
-                    If e = 13 Then sub担当者変更()
+                    If e <> 1 AndAlso TypeOf ctl Is NnsTextBox.NnsTextBox Then mbtnSink.Focus()
+                    If e = 13 Then sub担当者変更() : CntFP.cntsubFP_Disp(1)
                     RaiseEvent Frmプリント範囲_Out(e)
-                    If Not IsDisposed AndAlso Visible AndAlso ActiveControl Is Nothing AndAlso ctl IsNot Nothing Then ctl.Focus()
+                    If Not IsDisposed AndAlso Visible AndAlso ActiveControl Is mbtnSink Then ctl.Focus()
             End Select
         End Sub
 

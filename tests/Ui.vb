@@ -44,6 +44,7 @@ Public Class Ui
     End Sub
 
     Private Shared Sub Tick(sender As Object, e As EventArgs)
+        If Environment.GetEnvironmentVariable("UIDEBUG") = "1" Then Console.WriteLine(String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType.Name & ":" & x.Visible)) & " steps=" & mSteps.Count & " err=" & mError)
         If mError IsNot Nothing OrElse mSteps.Count = 0 Then Return
         Try
             If mSteps.Peek()() Then
@@ -68,7 +69,7 @@ Public Class Ui
     End Function
 
     ''' <summary>Waits for screen T on top, then does action with it (posted, as a user's input is).</summary>
-    Public Shared Sub On(Of T As Form)(action As Action(Of T))
+    Public Shared Sub [On](Of T As Form)(action As Action(Of T))
         mSteps.Enqueue(Function()
                            Dim f = Top(Of T)()
                            If f Is Nothing OrElse Not f.IsHandleCreated Then Return False
