@@ -19,9 +19,7 @@ Partial Public Class mFrmSK5104
 		RowTotal("U_DKEI") = CDec(RowTotal("U_DKEI")) + CDec(RowMain("U_DKEI"))
 		RowTotal("U_UKEI") = CDec(RowTotal("U_UKEI")) + CDec(RowMain("U_UKEI"))
 		RowTotal("U_URKEI") = CDec(RowTotal("U_URKEI")) + CDec(RowMain("U_URKEI"))
-		' The markdown is added with its sign flipped, so the total row holds the opposite sign to
-		' the detail rows.
-		RowTotal("U_UNEBIK") = CDec(RowTotal("U_UNEBIK")) + (CDec(RowMain("U_UNEBIK")) * -1)
+		RowTotal("U_UNEBIK") = CDec(RowTotal("U_UNEBIK")) + CDec(RowMain("U_UNEBIK"))
 		RowTotal("Z_KOSU") = CDec(RowTotal("Z_KOSU")) + CDec(RowMain("Z_KOSU"))
 		RowTotal("Z_UKEI") = CDec(RowTotal("Z_UKEI")) + CDec(RowMain("Z_UKEI"))
 		RowTotal("Z0_KOSU") = CDec(RowTotal("Z0_KOSU")) + CDec(RowMain("Z0_KOSU"))

@@ -19,7 +19,10 @@ Public Class Ui
     Public Shared Sub Run(scenario As CrossAppDomainDelegate)
         Dim d = AppDomain.CreateDomain("SK5104", Nothing, AppDomain.CurrentDomain.SetupInformation)
         Try
-            d.DoCallBack(scenario)
+            Dim t As New Threading.Thread(Sub() d.DoCallBack(scenario))
+            t.SetApartmentState(Threading.ApartmentState.STA)
+            t.Start()
+            If Not t.Join(TimeSpan.FromMinutes(5)) Then d.SetData("error", If(d.GetData("error"), "the program did not end"))
             Dim err = CStr(d.GetData("error"))
             If err IsNot Nothing Then Throw New Xunit.Sdk.XunitException(err)
         Finally
@@ -45,6 +48,13 @@ Public Class Ui
 
     Private Shared Sub Tick(sender As Object, e As EventArgs)
         If Environment.GetEnvironmentVariable("UIDEBUG") = "1" Then Console.WriteLine(String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType.Name & ":" & x.Visible)) & " steps=" & mSteps.Count & " err=" & mError)
+        If mError IsNot Nothing Then
+            AppDomain.CurrentDomain.SetData("error", mError)
+            For Each f In Application.OpenForms.Cast(Of Form).Reverse.ToList
+                f.Enabled = True
+                f.Close()
+            Next
+        End If
         If mError IsNot Nothing OrElse mSteps.Count = 0 Then Return
         Try
             If mSteps.Peek()() Then
@@ -55,9 +65,6 @@ Public Class Ui
             End If
         Catch ex As Exception
             mError = ex.ToString
-            For Each f In Application.OpenForms.Cast(Of Form).Reverse.ToList
-                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-            Next
         End Try
     End Sub
 
@@ -96,9 +103,30 @@ Public Class Ui
                        End Function)
     End Sub
 
+    ''' <summary>Waits for the save dialog and saves under the given file name.</summary>
+    Public Shared Sub Save(file As String)
+        mSteps.Enqueue(Function()
+                           Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.GetType.Name = "DialogForm")
+                           If f Is Nothing Then Return False
+                           Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+                           Dim dlg = f.GetType.GetField("owner", flags).GetValue(f)
+                           CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = file
+                           f.AcceptButton.PerformClick()
+                           Return True
+                       End Function)
+    End Sub
+
     ''' <summary>A function key pressed on a screen (through its KeyDown, as KeyPreview hands it).</summary>
     Public Shared Sub Key(f As Form, k As Keys)
         f.GetType.GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>A click on a row of a sheet (on its first column).</summary>
+    Public Shared Sub Click(sheet As Control, row As Integer)
+        Dim f = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim x = CInt(sheet.GetType.GetMethod("ColX", f).Invoke(sheet, {0})) + 2
+        Dim y = CInt(sheet.GetType.GetMethod("RowY", f).Invoke(sheet, {row})) + 2
+        sheet.GetType.GetMethod("OnMouseDown", f).Invoke(sheet, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
 
     ''' <summary>Runs SQL against the local database (test data).</summary>
