@@ -270,6 +270,8 @@ Partial Public Class mFrmSK5104
 
         '画面定義XMLファイルの読込み
         Call subXml_画面定義_Read()
+        ' An unreadable screen definition has closed the form; the start goes no further.
+        If IsDisposed Then Exit Sub
 
         gFrmプリント範囲.rbn1_3.Width = 155
         '期首月取得-----------------------------
@@ -297,6 +299,8 @@ Partial Public Class mFrmSK5104
     '　戻値：無
     '--------------------------------------------------------------------------------
     Private Sub FrmSK5104_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' mono raises Shown even for a form that Load has closed.
+        If IsDisposed Then Exit Sub
 
         With gFrmプリント範囲
             ' Shown is raised once for this form, so each handler is attached only once.

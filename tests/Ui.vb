@@ -19,7 +19,12 @@ Public Class Ui
     Public Shared Sub Run(scenario As CrossAppDomainDelegate)
         Dim d = AppDomain.CreateDomain("SK5104", Nothing, AppDomain.CurrentDomain.SetupInformation)
         Try
-            Dim t As New Threading.Thread(Sub() d.DoCallBack(scenario))
+            Dim t As New Threading.Thread(Sub()
+                                              Try
+                                                  d.DoCallBack(scenario)
+                                              Catch ex As AppDomainUnloadedException
+                                              End Try
+                                          End Sub)
             t.SetApartmentState(Threading.ApartmentState.STA)
             t.Start()
             If Not t.Join(TimeSpan.FromMinutes(5)) Then d.SetData("error", If(d.GetData("error"), "the program did not end"))
@@ -98,6 +103,7 @@ Public Class Ui
                            If f Is Nothing Then Return False
                            Dim text = CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                            Assert.Contains(expected, text)
+                           Console.WriteLine(text)
                            f.Close()
                            Return True
                        End Function)

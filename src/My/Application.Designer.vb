@@ -2,8 +2,12 @@ Namespace My
     Partial Friend Class MyApplication
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = gFrmSK5104
-            ' The launcher form is disabled, and mono ignores Close() on a disabled form, so the
-            ' Me.Close() that ends its Shown handler is carried out here, once that handler is done.
+            ' mono ignores Close() on a disabled form, and the launcher is disabled by design. It is
+            ' enabled while it loads (Load closes it on an unreadable screen definition), and closed
+            ' once its Shown handler is done: a Close() made inside the criteria screen's modal loop
+            ' would not end mono's message loop.
+            gFrmSK5104.Enabled = True
+            AddHandler gFrmSK5104.Load, Sub() gFrmSK5104.Enabled = False
             AddHandler gFrmSK5104.Shown, Sub()
                                              If Not gFrmSK5104.IsDisposed Then
                                                  gFrmSK5104.Enabled = True
