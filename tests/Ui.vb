@@ -102,8 +102,8 @@ Public Class Ui
                            Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.GetType.Name = "MessageBoxForm")
                            If f Is Nothing Then Return False
                            Dim text = CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                           Assert.Contains(expected, text)
                            Console.WriteLine(text)
+                           Assert.Contains(expected, text)
                            f.Close()
                            Return True
                        End Function)
