@@ -103,7 +103,7 @@ Partial Public Class mFrmSK5104
 				Case 3
 					' Characters 7 to 8 of the end date are the day when the value is eight digits
 					' in yyyyMMdd form. A value ending in 30 multiplies by 30.
-					RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * Convert.ToDouble(CDec(Mid(gobj日付管理.mintEnd月日付.ToString, 7, 2))), "#0.0"))
+					RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * Convert.ToDouble(CDec(Mid(gintE_Date.ToString, 7, 2))), "#0.0"))
 			End Select
 		End If
 		' Sell-through is (purchased - stock) / purchased. For example, 200 and 50 give 75.0. It
@@ -167,7 +167,7 @@ Partial Public Class mFrmSK5104
 					Case 2
 						RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * 7, "#0.0"))
 					Case 3
-						RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * Convert.ToDouble(CDec(Mid(gobj日付管理.mintEnd月日付.ToString, 7, 2))), "#0.0"))
+						RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * Convert.ToDouble(CDec(Mid(gintE_Date.ToString, 7, 2))), "#0.0"))
 				End Select
 			End If
 			If CInt(RowMain("S_KOSU")) <= 0 Or CInt(RowMain("S_KOSU")) - CInt(RowMain("Z_KOSU")) <= 0 Then

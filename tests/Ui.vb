@@ -27,7 +27,7 @@ Public Class Ui
                                           End Sub)
             t.SetApartmentState(Threading.ApartmentState.STA)
             t.Start()
-            If Not t.Join(TimeSpan.FromMinutes(5)) Then d.SetData("error", If(d.GetData("error"), "the program did not end"))
+            If Not t.Join(TimeSpan.FromMinutes(3)) Then d.SetData("error", If(d.GetData("error"), "the program did not end"))
             Dim err = CStr(d.GetData("error"))
             If err IsNot Nothing Then Throw New Xunit.Sdk.XunitException(err)
         Finally
@@ -52,7 +52,7 @@ Public Class Ui
     End Sub
 
     Private Shared Sub Tick(sender As Object, e As EventArgs)
-        If Environment.GetEnvironmentVariable("UIDEBUG") = "1" Then Console.WriteLine(String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType.Name & ":" & x.Visible)) & " steps=" & mSteps.Count & " err=" & mError)
+        If Environment.GetEnvironmentVariable("UIDEBUG") = "1" Then Console.WriteLine(String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType.Name & ":" & x.Visible & CStr(x.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(x)))) & " steps=" & mSteps.Count & " err=" & mError)
         If mError IsNot Nothing Then
             AppDomain.CurrentDomain.SetData("error", mError)
             For Each f In Application.OpenForms.Cast(Of Form).Reverse.ToList
@@ -61,6 +61,8 @@ Public Class Ui
             Next
         End If
         If mError IsNot Nothing OrElse mSteps.Count = 0 Then Return
+        ' a pause between steps lets a closed screen's modal loop end before the next input
+        If (Now - mWaited).TotalSeconds < 0.3 Then Return
         Try
             If mSteps.Peek()() Then
                 mSteps.Dequeue()
