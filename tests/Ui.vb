@@ -111,13 +111,17 @@ Public Class Ui
                        End Function)
     End Sub
 
-    ''' <summary>Waits for the save dialog and saves under the given file name.</summary>
+    ''' <summary>Waits for the save dialog and saves under the given file name (Nothing: cancels).</summary>
     Public Shared Sub Save(file As String)
         mSteps.Enqueue(Function()
                            Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.GetType.Name = "DialogForm")
                            If f Is Nothing Then Return False
                            Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
                            Dim dlg = f.GetType.GetField("owner", flags).GetValue(f)
+                           If file Is Nothing Then
+                               f.CancelButton.PerformClick()
+                               Return True
+                           End If
                            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = file
                            f.AcceptButton.PerformClick()
                            Return True
