@@ -52,7 +52,6 @@ Public Class Ui
     End Sub
 
     Private Shared Sub Tick(sender As Object, e As EventArgs)
-        If Environment.GetEnvironmentVariable("UIDEBUG") = "1" Then Console.WriteLine(String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType.Name & ":" & x.Visible & CStr(x.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(x)))) & " steps=" & mSteps.Count & " err=" & mError)
         If mError IsNot Nothing Then
             AppDomain.CurrentDomain.SetData("error", mError)
             For Each f In Application.OpenForms.Cast(Of Form).Reverse.ToList
