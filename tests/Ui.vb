@@ -15,24 +15,29 @@ Public Class Ui
     Private Shared mError As String
     Private Shared mWaited As Date
 
-    ''' <summary>Runs scenario (a Shared Sub that queues steps, then calls Start) in a new domain.</summary>
-    Public Shared Sub Run(scenario As CrossAppDomainDelegate)
-        Dim d = AppDomain.CreateDomain("SK5104", Nothing, AppDomain.CurrentDomain.SetupInformation)
-        Try
-            Dim t As New Threading.Thread(Sub()
-                                              Try
-                                                  d.DoCallBack(scenario)
-                                              Catch ex As AppDomainUnloadedException
-                                              End Try
-                                          End Sub)
-            t.SetApartmentState(Threading.ApartmentState.STA)
-            t.Start()
-            If Not t.Join(TimeSpan.FromMinutes(3)) Then d.SetData("error", If(d.GetData("error"), "the program did not end"))
-            Dim err = CStr(d.GetData("error"))
-            If err IsNot Nothing Then Throw New Xunit.Sdk.XunitException(err)
-        Finally
-            AppDomain.Unload(d)
-        End Try
+    ''' <summary>
+    ''' Runs scenario (a Shared Sub that queues steps, then calls Start) in a process of its own, in
+    ''' the program folder given (by default this one); returns what it printed, and fails with it
+    ''' unless the scenario went through (or, ending, the program ended by itself).
+    ''' </summary>
+    Public Shared Function Run(scenario As Action, Optional folder As String = Nothing, Optional ending As Boolean = False) As String
+        Dim info As New ProcessStartInfo("mono", "Tests.exe " & scenario.Method.DeclaringType.FullName & " " & scenario.Method.Name) With {
+            .WorkingDirectory = If(folder, AppDomain.CurrentDomain.BaseDirectory), .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p = Process.Start(info)
+            Dim out = p.StandardOutput.ReadToEndAsync, err = p.StandardError.ReadToEndAsync
+            If Not p.WaitForExit(180000) Then p.Kill()
+            Dim text = out.Result & err.Result
+            If Not (ending OrElse text.Contains("SCENARIO OK")) Then Throw New Xunit.Sdk.XunitException(text)
+            Return text
+        End Using
+    End Function
+
+    ''' <summary>A scenario's process: runs the Shared Sub named by the arguments.</summary>
+    Public Shared Sub Main(args As String())
+        Type.GetType(args(0)).GetMethod(args(1), BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
+        Console.WriteLine(If(mError, "SCENARIO OK"))
+        Console.Out.Flush()
+        Environment.Exit(0)
     End Sub
 
     ''' <summary>Starts the program as its exe does, and plays the queued steps.</summary>
@@ -48,12 +53,10 @@ Public Class Ui
         End Try
         mTimer.Stop()
         If mError Is Nothing AndAlso mSteps.Count > 0 Then mError = mSteps.Count & " steps were not reached"
-        AppDomain.CurrentDomain.SetData("error", mError)
     End Sub
 
     Private Shared Sub Tick(sender As Object, e As EventArgs)
         If mError IsNot Nothing Then
-            AppDomain.CurrentDomain.SetData("error", mError)
             For Each f In Application.OpenForms.Cast(Of Form).Reverse.ToList
                 f.Enabled = True
                 f.Close()
