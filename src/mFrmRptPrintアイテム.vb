@@ -3,6 +3,7 @@
 ''' 1:プレビュー（閉じるまで表示） 2:即印刷（gstrPrinterNm、未設定は既定のプリンター） 3:ＰＤＦ出力
 ''' （gobjCommDB.mstrCSV_Write_File_Name）を行う。2・3 は出力後に閉じる。
 ''' 進捗は帳票が gcntFP に表示するので、gcntFP をこの画面に載せる。
+''' mFrmRptPrint週 はこの画面を継ぎ、帳票と見出しだけを替える。
 ''' </summary>
 Public Class mFrmRptPrintアイテム
 
@@ -10,16 +11,15 @@ Public Class mFrmRptPrintアイテム
 
     Private Sub mFrmRptPrintアイテム_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Me.Text = gstrPGMID & " " & gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.CntHP.mcntHP_NAME(0)
-        Call subFkey_Init(Me)
+        Me.Text = gstrPGMID & " " & FncTitle()
+        Call subFkey_Init()
         AddHandler gcntFP.cntFkey_Down, AddressOf gcntFP_cntFkey_Down
 
     End Sub
 
     Private Sub mFrmRptPrintアイテム_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
-        Dim rpt As New Rptアイテム_Out
-        Call subRpt_Out(Me, rpt, vwrRpt)
+        Call subRpt_Out(FncRpt())
 
     End Sub
 
@@ -43,21 +43,31 @@ Public Class mFrmRptPrintアイテム
     Private Sub mFrmRptPrintアイテム_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         RemoveHandler gcntFP.cntFkey_Down, AddressOf gcntFP_cntFkey_Down
-        Call subFkey_End(Me)
+        Me.Controls.Remove(gcntFP)      '共有のパネルなので画面と一緒に破棄させない
 
     End Sub
 
-#Region "帳票出力（mFrmRptPrint週 と共用）"
+#Region "帳票出力"
+
+    ''' <summary>出力する帳票。</summary>
+    Protected Overridable Function FncRpt() As DataDynamics.ActiveReports.ActiveReport
+        Return New Rptアイテム_Out
+    End Function
+
+    ''' <summary>呼び出し元画面の見出し。</summary>
+    Protected Overridable Function FncTitle() As String
+        Return gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.CntHP.mcntHP_NAME(0)
+    End Function
 
     ''' <summary>
     ''' gcntFP を画面下に載せ、F1(戻る) だけを表示する。
     ''' </summary>
-    Friend Shared Sub subFkey_Init(ByVal frm As Form)
+    Private Sub subFkey_Init()
 
         gcntFP.Location = New System.Drawing.Point(0, 614)
         gcntFP.Size = New System.Drawing.Size(1014, 99)
         gcntFP.TabStop = False
-        frm.Controls.Add(gcntFP)
+        Me.Controls.Add(gcntFP)
 
         gcntFP.mcntFP_Init()
         gcntFP.mcntFPintF_FUNC(0) = True
@@ -72,29 +82,20 @@ Public Class mFrmRptPrintアイテム
     End Sub
 
     ''' <summary>
-    ''' gcntFP を画面から外す（共有のパネルなので画面と一緒に破棄させない）。
-    ''' </summary>
-    Friend Shared Sub subFkey_End(ByVal frm As Form)
-
-        frm.Controls.Remove(gcntFP)
-
-    End Sub
-
-    ''' <summary>
     ''' 帳票を作成し、gintPrintType に従って表示・印刷・ＰＤＦ出力する。
     ''' </summary>
-    Friend Shared Sub subRpt_Out(ByVal frm As Form, ByVal rpt As DataDynamics.ActiveReports.ActiveReport, ByVal vwr As DataDynamics.ActiveReports.Viewer.Viewer)
+    Private Sub subRpt_Out(ByVal rpt As DataDynamics.ActiveReports.ActiveReport)
 
-        frm.Refresh()
-        frm.Cursor = Cursors.WaitCursor
+        Me.Refresh()
+        Me.Cursor = Cursors.WaitCursor
         Try
             rpt.Run()
             gcntFP.cntsubFP_Disp(1)
 
             Select Case gintPrintType
                 Case 1      'プレビュー
-                    vwr.Document = rpt.Document
-                    vwr.Focus()
+                    vwrRpt.Document = rpt.Document
+                    vwrRpt.Focus()
                 Case 2      '即印刷
                     If gstrPrinterNm <> "" Then
                         rpt.Document.Printer.PrinterName = gstrPrinterNm
@@ -108,10 +109,10 @@ Public Class mFrmRptPrintアイテム
             gobjCommDB.psbログ出力ERR(gstrPGMID, "帳票出力", ex)
             MsgBox(ex.Message)
         End Try
-        frm.Cursor = Cursors.Default
+        Me.Cursor = Cursors.Default
 
         If gintPrintType <> 1 Then
-            frm.Close()
+            Me.Close()
         End If
 
     End Sub
