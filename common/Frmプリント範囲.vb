@@ -240,6 +240,17 @@ Namespace Frmプリント範囲
             RaiseEvent Frmプリント範囲_Disp_New_Go()
         End Sub
 
+        ''' <summary>
+        ''' 終了（F1）で閉じる時、この画面を持ち主として出たメッセージを破棄する。残すと mono が終了時に
+        ''' それらを後始末する際、フォントの片付いたこの画面を並べ直して落ちる。
+        ''' </summary>
+        Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+            MyBase.OnFormClosed(e)
+            For Each frm As Form In OwnedForms
+                frm.Dispose()
+            Next
+        End Sub
+
         ''' <summary>定義から各欄を置く（見出し、From/To、自由選択、ラジオ、チェック）と Tab 順。</summary>
         Private Sub subLayout()
             Dim lstTab As New List(Of Control)

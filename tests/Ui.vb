@@ -18,7 +18,8 @@ Public Class Ui
     ''' <summary>
     ''' Runs scenario (a Shared Sub that queues steps, then calls Start) in a process of its own, in
     ''' the program folder given (by default this one); returns what it printed, and fails with it
-    ''' unless the scenario went through (or, ending, the program ended by itself).
+    ''' unless the scenario went through and the process exited with 0 (or, ending, the program ended
+    ''' by itself).
     ''' </summary>
     Public Shared Function Run(scenario As Action, Optional folder As String = Nothing, Optional ending As Boolean = False) As String
         Dim info As New ProcessStartInfo("mono", "Tests.exe " & scenario.Method.DeclaringType.FullName & " " & scenario.Method.Name) With {
@@ -27,17 +28,16 @@ Public Class Ui
             Dim out = p.StandardOutput.ReadToEndAsync, err = p.StandardError.ReadToEndAsync
             If Not p.WaitForExit(180000) Then p.Kill()
             Dim text = out.Result & err.Result
-            If Not (ending OrElse text.Contains("SCENARIO OK")) Then Throw New Xunit.Sdk.XunitException(text)
+            If Not (ending OrElse text.Contains("SCENARIO OK") AndAlso p.ExitCode = 0) Then Throw New Xunit.Sdk.XunitException(text)
             Return text
         End Using
     End Function
 
-    ''' <summary>A scenario's process: runs the Shared Sub named by the arguments.</summary>
+    ''' <summary>A scenario's process: runs the Shared Sub named by the arguments, then ends as the program does.</summary>
     Public Shared Sub Main(args As String())
         Type.GetType(args(0)).GetMethod(args(1), BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
         Console.WriteLine(If(mError, "SCENARIO OK"))
         Console.Out.Flush()
-        Environment.Exit(0)
     End Sub
 
     ''' <summary>Starts the program as its exe does, and plays the queued steps.</summary>
