@@ -60,12 +60,11 @@ Public Class mFrmRptPrintアイテム
     End Function
 
     ''' <summary>
-    ''' gcntFP を画面下に載せ、F1(戻る) だけを表示する。
+    ''' gcntFP を画面下（フォントに合わせて広がった帳票の下）に載せ、F1(戻る) だけを表示する。
     ''' </summary>
     Private Sub subFkey_Init()
 
-        gcntFP.Location = New System.Drawing.Point(0, 614)
-        gcntFP.Size = New System.Drawing.Size(1014, 99)
+        gcntFP.SetBounds(0, vwrRpt.Bottom, Me.ClientSize.Width, Me.ClientSize.Height - vwrRpt.Bottom)
         gcntFP.TabStop = False
         Me.Controls.Add(gcntFP)
 
