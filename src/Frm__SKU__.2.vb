@@ -137,7 +137,7 @@ Public Class Frm週間SKU分析
                     ' for F7.
                     gintPrintType = 1
                     LobjFrmRptPrint週.ShowDialog()
-                    LobjFrmRptPrint週 = Nothing
+                    LobjFrmRptPrint週.Dispose()
 
                 End If
 
@@ -156,7 +156,7 @@ Public Class Frm週間SKU分析
 
                     gintPrintType = 2
                     LobjFrmRptPrint週.ShowDialog()
-                    LobjFrmRptPrint週 = Nothing
+                    LobjFrmRptPrint週.Dispose()
 
                     With gobjCommDB
                         If .FncGET_MSG(25, 25) Then
@@ -181,7 +181,7 @@ Public Class Frm週間SKU分析
                     If subPDF週_Out() = 0 Then
                         gintPrintType = 3
                         LobjFrmRptPrint週.ShowDialog()
-                        LobjFrmRptPrint週 = Nothing
+                        LobjFrmRptPrint週.Dispose()
 
                     End If
                 Else
@@ -733,19 +733,23 @@ Public Class Frm週間SKU分析
                 ' The file title, the total block and the weekly block are written in that order.
                 ' The first failure stops the remaining writes.
                 If (fncCSV_Write_Head()) Then       'CSV見出し行書き込み処理
-                    'CSV中項目見出し行書き込み処理
-                    If (fncCSV_Write_Item_Total()) Then
-                        'CSV データ行書き込み処理
-                        If (fncCSV_Write_Item()) Then
-                            With gobjCommDB
-                                If .FncGET_MSG(27, 27) Then
-                                    CntFP.mcntFPstrMsg = .mstrMsg_1
-                                End If
-                            End With
-                            CntFP.cntsubFP_Disp(5)
-                            ' The folder is remembered only after all three blocks were written.
-                            gstrIniCSV_WRITE_PATHLast = .mstrCSV_Write_Path
-                        End If
+                    'CSV中項目見出し行書き込み処理、CSV データ行書き込み処理
+                    If fncCSV_Write_Item_Total() AndAlso fncCSV_Write_Item() Then
+                        With gobjCommDB
+                            If .FncGET_MSG(27, 27) Then
+                                CntFP.mcntFPstrMsg = .mstrMsg_1
+                            End If
+                        End With
+                        CntFP.cntsubFP_Disp(5)
+                        ' The folder is remembered only after all three blocks were written.
+                        gstrIniCSV_WRITE_PATHLast = .mstrCSV_Write_Path
+                    Else
+                        With gobjCommDB
+                            If .FncGET_MSG(20, 20) Then
+                                CntFP.mcntFPstrMsg = .mstrMsg_1
+                            End If
+                        End With
+                        CntFP.cntsubFP_Disp(5)
                     End If
                 End If
             ElseIf LintWork = 1 Then
@@ -850,8 +854,8 @@ Public Class Frm週間SKU分析
 
                 LstrOutBuf = LstrOutBuf & gFncBUMON_Nm_Get(LdtbSyohin.Item("部門")) & ","
                 LstrOutBuf = LstrOutBuf & gFncMAKER_Nm_Get(LdtbSyohin.Item("メーカー")) & ","
-                LstrOutBuf = LstrOutBuf & CStr(LdtbSyohin.Item("品番")) & ","
-                LstrOutBuf = LstrOutBuf & CStr(LdtbSyohin.Item("名前")) & ","
+                LstrOutBuf = LstrOutBuf & Replace(CStr(LdtbSyohin.Item("品番")), ",", " ") & ","
+                LstrOutBuf = LstrOutBuf & Replace(CStr(LdtbSyohin.Item("名前")), ",", " ") & ","
                 LstrOutBuf = LstrOutBuf & Format(CDec(LdtbSyohin.Item("上代")), "#0") & ","
                 LstrOutBuf = LstrOutBuf & Format(CDec(LdtbSyohin.Item("仕入数")), "#0") & ","
                 LstrOutBuf = LstrOutBuf & Format(CDec(LdtbSyohin.Item("売上数")), "#0") & ","
@@ -898,7 +902,9 @@ Public Class Frm週間SKU分析
         '見出しタイトル行書き込み
         If FncItem_Head_Write() Then
             '商品行書き込み      
-            FncItem_Item_Write()
+            blnRet = FncItem_Item_Write()
+        Else
+            blnRet = False
         End If
 
         Return blnRet

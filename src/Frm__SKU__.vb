@@ -365,7 +365,7 @@ Public Class Frm店舗SKU分析
 
         Else
 
-            Call subgdtb店明細_UPDATE(ROW)
+            Call subgdtb店明細_UPDATE(ROW, CInt(dtr!NO))
 
         End If
 
@@ -432,7 +432,7 @@ Public Class Frm店舗SKU分析
 
     End Sub
 
-    Private Sub subgdtb店明細_UPDATE(ByVal ROW As DataRow)
+    Private Sub subgdtb店明細_UPDATE(ByVal ROW As DataRow, ByVal intYoko_NO As Integer)
         Dim intROWno As Integer
         Dim dib() As Object
         Dim dtrTEN As DataRow
@@ -440,9 +440,9 @@ Public Class Frm店舗SKU分析
         Dim strCOL2 As String
         Dim strCOL3 As String
 
-        strCOL1 = "U_" & Format(mintYoko_CO, "00")
-        strCOL2 = "S_" & Format(mintYoko_CO, "00")
-        strCOL3 = "Z_" & Format(mintYoko_CO, "00")
+        strCOL1 = "U_" & Format(intYoko_NO, "00")
+        strCOL2 = "S_" & Format(intYoko_NO, "00")
+        strCOL3 = "Z_" & Format(intYoko_NO, "00")
         Dim intTen_No As Integer
 
         intTen_No = ROW!TENPO

@@ -180,7 +180,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                     ' gintPrintType tells the shared print form what to do: 1 for F5, 2 for F6, 3
                     ' for F7. It must be set before ShowDialog.
                     frm.ShowDialog()
-                    frm = Nothing
+                    frm.Dispose()
                 End If
 
 
@@ -204,7 +204,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                     '印刷設定
                     gintPrintType = 2
                     frm.ShowDialog()
-                    frm = Nothing
+                    frm.Dispose()
                     '完了中表示
                     With gobjCommDB
                         If .FncGET_MSG(25, 25) = True Then
@@ -235,7 +235,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                         '印刷設定
                         gintPrintType = 3
                         frm.ShowDialog()
-                        frm = Nothing
+                        frm.Dispose()
                     End If
                 Else
                     CntFP.mcntFPstrMsg = ""
@@ -556,18 +556,24 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
         Select Case intCSV_Write_Status
             Case 0  'パス指定、書き込み実行'
                 If fncCSV_Write_Head() Then
-                    If fncCSV_Write_Item_Total() Then
-                        If fncCSV_Write_Item() Then
-                            '完了中表示
-                            With gobjCommDB
-                                If .FncGET_MSG(27, 27) = True Then
-                                    CntFP.mcntFPstrMsg = .mstrMsg_1
-                                End If
-                            End With
-                            CntFP.cntsubFP_Disp(F印刷)
-                            'ファイルパスの保存
-                            gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path '書出し先ファイルパス
-                        End If
+                    If fncCSV_Write_Item_Total() AndAlso fncCSV_Write_Item() Then
+                        '完了中表示
+                        With gobjCommDB
+                            If .FncGET_MSG(27, 27) = True Then
+                                CntFP.mcntFPstrMsg = .mstrMsg_1
+                            End If
+                        End With
+                        CntFP.cntsubFP_Disp(F印刷)
+                        'ファイルパスの保存
+                        gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path '書出し先ファイルパス
+                    Else
+                        '書き込みエラー
+                        With gobjCommDB
+                            If .FncGET_MSG(20, 20) = True Then
+                                CntFP.mcntFPstrMsg = .mstrMsg_1
+                            End If
+                        End With
+                        CntFP.cntsubFP_Disp(F印刷)
                     End If
                 End If
             Case 1                                    'ファイル名入力な'
@@ -597,8 +603,8 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
 
     ''' <summary>
     ''' The first write passes False and every later write passes True. The title line carries its
-    ''' own vbCrLf. Only this part reports a failure with a message box; a failure in the totals or
-    ''' item parts ends the chain with no message.
+    ''' own vbCrLf. Only this part reports a failure with a message box; the caller shows a failure in
+    ''' the totals or item parts in the footer.
     ''' </summary>
     Private Function fncCSV_Write_Head() As Boolean
 
@@ -828,8 +834,8 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                     strCSV_OutWrite += Format(CInt(rowData("順位")), "#0") + "," '順位
                     strCSV_OutWrite += gFncBUMON_Nm_Get(CInt(rowData("部門"))) + ","             'アイテム区分
                     strCSV_OutWrite += gFncMAKER_Nm_Get(CInt(rowData("メーカー"))) + ","           'ブランド
-                    strCSV_OutWrite += CStr(rowData("品番")) + ","            '品番
-                    strCSV_OutWrite += CStr(rowData("名前")) + ","         '商品名
+                    strCSV_OutWrite += Replace(CStr(rowData("品番")), ",", " ") + ","            '品番
+                    strCSV_OutWrite += Replace(CStr(rowData("名前")), ",", " ") + ","         '商品名
                     strCSV_OutWrite += Format(CDec(rowData("上代")), "#0") + "," '上代
 
                     strCSV_OutWrite += Format(CDec(rowData("仕入数")), "#0") + "," '仕入数

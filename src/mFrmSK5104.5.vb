@@ -252,15 +252,15 @@ Partial Public Class mFrmSK5104
             Case 11
                 RowFind("1W_URIAGE") = CDec(RowFind("1W_URIAGE")) + CDec(dROW("URIALL_KOSU"))
                 RowFind("1W_SIIRE") = CDec(RowFind("1W_SIIRE")) + CDec(dROW("SIRALL_KOSU"))
-                RowFind("1W_WORK") = CDec(dROW("SIRALL_KOSU")) + CDec(dROW("ZAI_R_KOSU")) + CDec(dROW("IDOALL_KOSU")) - CDec(dROW("URIALL_KOSU"))
+                RowFind("1W_WORK") = CDec(RowFind("1W_WORK")) + CDec(dROW("SIRALL_KOSU")) + CDec(dROW("ZAI_R_KOSU")) + CDec(dROW("IDOALL_KOSU")) - CDec(dROW("URIALL_KOSU"))
             Case 12
                 RowFind("2W_URIAGE") = CDec(RowFind("2W_URIAGE")) + CDec(dROW("URIALL_KOSU"))
                 RowFind("2W_SIIRE") = CDec(RowFind("2W_SIIRE")) + CDec(dROW("SIRALL_KOSU"))
-                RowFind("2W_WORK") = CDec(dROW("SIRALL_KOSU")) + CDec(dROW("ZAI_R_KOSU")) + CDec(dROW("IDOALL_KOSU")) - CDec(dROW("URIALL_KOSU"))
+                RowFind("2W_WORK") = CDec(RowFind("2W_WORK")) + CDec(dROW("SIRALL_KOSU")) + CDec(dROW("ZAI_R_KOSU")) + CDec(dROW("IDOALL_KOSU")) - CDec(dROW("URIALL_KOSU"))
             Case 13
                 RowFind("3W_URIAGE") = CDec(RowFind("3W_URIAGE")) + CDec(dROW("URIALL_KOSU"))
                 RowFind("3W_SIIRE") = CDec(RowFind("3W_SIIRE")) + CDec(dROW("SIRALL_KOSU"))
-                RowFind("3W_WORK") = CDec(dROW("SIRALL_KOSU")) + CDec(dROW("ZAI_R_KOSU")) + CDec(dROW("IDOALL_KOSU")) - CDec(dROW("URIALL_KOSU"))
+                RowFind("3W_WORK") = CDec(RowFind("3W_WORK")) + CDec(dROW("SIRALL_KOSU")) + CDec(dROW("ZAI_R_KOSU")) + CDec(dROW("IDOALL_KOSU")) - CDec(dROW("URIALL_KOSU"))
             Case 14
                 RowFind("4W_URIAGE") = CDec(RowFind("4W_URIAGE")) + CDec(dROW("URIALL_KOSU"))
                 RowFind("4W_SIIRE") = CDec(RowFind("4W_SIIRE")) + CDec(dROW("SIRALL_KOSU"))
@@ -354,9 +354,8 @@ Partial Public Class mFrmSK5104
         intESDATE = CInt(RowFind("ESDATE"))
         int売上S = CInt(dROW("TENPOJAN_UKEI_S"))
         ' Keeps the smallest nonzero value, with 0 meaning unset. For example, 0 then 20 gives 20,
-        ' then 15 gives 15, and a later 25 is ignored. A source value of 0 resets the column to
-        ' unset.
-        If intSSDATE = 0 Or intSSDATE > int売上S Then
+        ' then 15 gives 15, and a later 25 or 0 is ignored.
+        If intSSDATE = 0 Or (int売上S <> 0 And intSSDATE > int売上S) Then
             RowFind("SSDATE") = int売上S
         End If
 
