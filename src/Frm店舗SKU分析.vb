@@ -80,66 +80,66 @@ Public Class Frm店舗SKU分析
         CntFP.mcntFPintF_FUNC(0) = True
 
         ' 操作キー表示番号１
-        CntFP.mcntFPintF_FUNC(1) = True
+        CntFP.mcntFPintF_FUNC(F終了) = True
         ' 操作キー表示内容(1～12)
-        CntFP.mcntFPstrL_NAME(1) = "F" & 1
+        CntFP.mcntFPstrL_NAME(F終了) = "F" & F終了
         ' 操作キー表示内容
-        CntFP.mcntFPstrB_NAME(1) = "戻る"
+        CntFP.mcntFPstrB_NAME(F終了) = "戻る"
         ' 操作キー背景色
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
+        CntFP.mcntFPcolBColor(F終了) = Color.LightCoral
         '操作キー文字色
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPcolFColor(F終了) = Color.Black
 
 
-        CntFP.mcntFPintF_FUNC(3) = False
+        CntFP.mcntFPintF_FUNC(F中止) = False
         ' 操作キー表示内容(1～12)
-        CntFP.mcntFPstrL_NAME(3) = "F" & 3
+        CntFP.mcntFPstrL_NAME(F中止) = "F" & F中止
         ' 操作キー表示内容
-        CntFP.mcntFPstrB_NAME(3) = "中止"
+        CntFP.mcntFPstrB_NAME(F中止) = "中止"
         ' 操作キー背景色
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
+        CntFP.mcntFPcolBColor(F中止) = Color.LightPink
         '操作キー文字色
-        CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPcolFColor(F中止) = Color.Red
 
-        CntFP.mcntFPintF_FUNC(5) = False
+        CntFP.mcntFPintF_FUNC(F印刷) = False
         ' 操作キー表示内容(1～12)
-        CntFP.mcntFPstrL_NAME(5) = "F" & 5
+        CntFP.mcntFPstrL_NAME(F印刷) = "F" & F印刷
         ' 操作キー表示内容
-        CntFP.mcntFPstrB_NAME(5) = "印刷"
+        CntFP.mcntFPstrB_NAME(F印刷) = "印刷"
         ' 操作キー背景色
-        CntFP.mcntFPcolBColor(5) = gcolB表示
+        CntFP.mcntFPcolBColor(F印刷) = gcolB表示
         '操作キー文字色
-        CntFP.mcntFPcolFColor(5) = gcolF表示
+        CntFP.mcntFPcolFColor(F印刷) = gcolF表示
 
-        CntFP.mcntFPintF_FUNC(6) = False
+        CntFP.mcntFPintF_FUNC(F即印刷) = False
         ' 操作キー表示内容(1～12)
-        CntFP.mcntFPstrL_NAME(6) = "F" & 6
+        CntFP.mcntFPstrL_NAME(F即印刷) = "F" & F即印刷
         ' 操作キー表示内容
-        CntFP.mcntFPstrB_NAME(6) = "即印刷"
+        CntFP.mcntFPstrB_NAME(F即印刷) = "即印刷"
         ' 操作キー背景色
-        CntFP.mcntFPcolBColor(6) = gcolB即印字
+        CntFP.mcntFPcolBColor(F即印刷) = gcolB即印字
         '操作キー文字色
-        CntFP.mcntFPcolFColor(6) = gcolF即印字
+        CntFP.mcntFPcolFColor(F即印刷) = gcolF即印字
 
-        CntFP.mcntFPintF_FUNC(7) = False
+        CntFP.mcntFPintF_FUNC(FＰＤＦ) = False
         ' 操作キー表示内容(1～12)
-        CntFP.mcntFPstrL_NAME(7) = "F" & 7
+        CntFP.mcntFPstrL_NAME(FＰＤＦ) = "F" & FＰＤＦ
         ' 操作キー表示内容
-        CntFP.mcntFPstrB_NAME(7) = "ＰＤＦ"
+        CntFP.mcntFPstrB_NAME(FＰＤＦ) = "ＰＤＦ"
         ' 操作キー背景色
-        CntFP.mcntFPcolBColor(7) = gcolBＰＤＦ
+        CntFP.mcntFPcolBColor(FＰＤＦ) = gcolBＰＤＦ
         '操作キー文字色
-        CntFP.mcntFPcolFColor(7) = gcolFＰＤＦ
+        CntFP.mcntFPcolFColor(FＰＤＦ) = gcolFＰＤＦ
 
-        CntFP.mcntFPintF_FUNC(8) = False
+        CntFP.mcntFPintF_FUNC(FＣＳＶ) = False
         ' 操作キー表示内容(1～12)
-        CntFP.mcntFPstrL_NAME(8) = "F" & 8
+        CntFP.mcntFPstrL_NAME(FＣＳＶ) = "F" & FＣＳＶ
         ' 操作キー表示内容
-        CntFP.mcntFPstrB_NAME(8) = "ＣＳＶ"
+        CntFP.mcntFPstrB_NAME(FＣＳＶ) = "ＣＳＶ"
         ' 操作キー背景色
-        CntFP.mcntFPcolBColor(8) = gcolBＣＳＶ
+        CntFP.mcntFPcolBColor(FＣＳＶ) = gcolBＣＳＶ
         '操作キー文字色
-        CntFP.mcntFPcolFColor(8) = gcolFＣＳＶ
+        CntFP.mcntFPcolFColor(FＣＳＶ) = gcolFＣＳＶ
 
         CntFP.mcntFPintF_FUNC(F表示) = False
         ' 操作キー表示内容(1～12)

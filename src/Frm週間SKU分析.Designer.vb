@@ -41,7 +41,7 @@ Partial Class Frm週間SKU分析
         Me.mrs明細.MaxMRows = 1
         Me.mrs明細.Name = "mrs明細"
         Me.mrs明細.RowFooters.MaxMFooters = 1
-        Me.mrs明細.RowHeaders.AllowResize = CType(1, GrapeCity.Win.ElTabelle.DirectionMode)
+        Me.mrs明細.RowHeaders.AllowResize = GrapeCity.Win.ElTabelle.DirectionMode.Vertical
         Me.mrs明細.RowHeaders.MaxMHeaders = 1
         Me.mrs明細.Size = New System.Drawing.Size(989, 408)
         Me.mrs明細.TabIndex = 27
@@ -54,7 +54,7 @@ Partial Class Frm週間SKU分析
         Me.mrs合計.MaxMRows = 1
         Me.mrs合計.Name = "mrs合計"
         Me.mrs合計.RowFooters.MaxMFooters = 1
-        Me.mrs合計.RowHeaders.AllowResize = CType(1, GrapeCity.Win.ElTabelle.DirectionMode)
+        Me.mrs合計.RowHeaders.AllowResize = GrapeCity.Win.ElTabelle.DirectionMode.Vertical
         Me.mrs合計.RowHeaders.MaxMHeaders = 1
         Me.mrs合計.Size = New System.Drawing.Size(989, 58)
         Me.mrs合計.TabIndex = 26

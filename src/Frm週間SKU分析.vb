@@ -21,9 +21,8 @@ Public Class Frm週間SKU分析
             Exit Sub
         End If
         If e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F24 Then
-            ' Keys.F1 is 112, so F1 becomes 1 and F12 becomes 12, which matches the F constants
-            ' above.
-            CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
+            ' F1 becomes 1 and F12 becomes 12, which matches the F constants above.
+            CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
             Exit Sub
         End If
 
@@ -60,48 +59,48 @@ Public Class Frm週間SKU分析
 
         CntFP.mcntFP_Init()
         CntFP.mcntFPintF_FUNC(0) = True
-        CntFP.mcntFPintF_FUNC(1) = True
-        CntFP.mcntFPstrL_NAME(1) = "F" & 1
-        CntFP.mcntFPstrB_NAME(1) = "戻る"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPintF_FUNC(F終了) = True
+        CntFP.mcntFPstrL_NAME(F終了) = "F" & F終了
+        CntFP.mcntFPstrB_NAME(F終了) = "戻る"
+        CntFP.mcntFPcolBColor(F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(F終了) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(3) = False
-        CntFP.mcntFPstrL_NAME(3) = "F" & 3
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
-        CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPintF_FUNC(F中止) = False
+        CntFP.mcntFPstrL_NAME(F中止) = "F" & F中止
+        CntFP.mcntFPstrB_NAME(F中止) = "中止"
+        CntFP.mcntFPcolBColor(F中止) = Color.LightPink
+        CntFP.mcntFPcolFColor(F中止) = Color.Red
 
-        CntFP.mcntFPintF_FUNC(5) = True
-        CntFP.mcntFPstrL_NAME(5) = "F" & 5
-        CntFP.mcntFPstrB_NAME(5) = "印刷"
-        CntFP.mcntFPcolBColor(5) = gcolB表示
-        CntFP.mcntFPcolFColor(5) = gcolF表示
+        CntFP.mcntFPintF_FUNC(F印刷) = True
+        CntFP.mcntFPstrL_NAME(F印刷) = "F" & F印刷
+        CntFP.mcntFPstrB_NAME(F印刷) = "印刷"
+        CntFP.mcntFPcolBColor(F印刷) = gcolB表示
+        CntFP.mcntFPcolFColor(F印刷) = gcolF表示
 
-        CntFP.mcntFPintF_FUNC(6) = True
-        CntFP.mcntFPstrL_NAME(6) = "F" & 6
-        CntFP.mcntFPstrB_NAME(6) = "即印刷"
-        CntFP.mcntFPcolBColor(6) = gcolB即印字
-        CntFP.mcntFPcolFColor(6) = gcolF即印字
+        CntFP.mcntFPintF_FUNC(F即印刷) = True
+        CntFP.mcntFPstrL_NAME(F即印刷) = "F" & F即印刷
+        CntFP.mcntFPstrB_NAME(F即印刷) = "即印刷"
+        CntFP.mcntFPcolBColor(F即印刷) = gcolB即印字
+        CntFP.mcntFPcolFColor(F即印刷) = gcolF即印字
 
 
-        CntFP.mcntFPintF_FUNC(7) = True
-        CntFP.mcntFPstrL_NAME(7) = "F" & 7
-        CntFP.mcntFPstrB_NAME(7) = "ＰＤＦ"
-        CntFP.mcntFPcolBColor(7) = gcolBＰＤＦ
-        CntFP.mcntFPcolFColor(7) = gcolFＰＤＦ
+        CntFP.mcntFPintF_FUNC(FＰＤＦ) = True
+        CntFP.mcntFPstrL_NAME(FＰＤＦ) = "F" & FＰＤＦ
+        CntFP.mcntFPstrB_NAME(FＰＤＦ) = "ＰＤＦ"
+        CntFP.mcntFPcolBColor(FＰＤＦ) = gcolBＰＤＦ
+        CntFP.mcntFPcolFColor(FＰＤＦ) = gcolFＰＤＦ
 
-        CntFP.mcntFPintF_FUNC(8) = True
-        CntFP.mcntFPstrL_NAME(8) = "F" & 8
-        CntFP.mcntFPstrB_NAME(8) = "ＣＳＶ"
-        CntFP.mcntFPcolBColor(8) = gcolBＣＳＶ
-        CntFP.mcntFPcolFColor(8) = gcolFＣＳＶ
+        CntFP.mcntFPintF_FUNC(FＣＳＶ) = True
+        CntFP.mcntFPstrL_NAME(FＣＳＶ) = "F" & FＣＳＶ
+        CntFP.mcntFPstrB_NAME(FＣＳＶ) = "ＣＳＶ"
+        CntFP.mcntFPcolBColor(FＣＳＶ) = gcolBＣＳＶ
+        CntFP.mcntFPcolFColor(FＣＳＶ) = gcolFＣＳＶ
 
-        CntFP.mcntFPintF_FUNC(12) = False
-        CntFP.mcntFPstrL_NAME(12) = "F" & 12
-        CntFP.mcntFPstrB_NAME(12) = "表示"
-        CntFP.mcntFPcolBColor(12) = gcolB表示
-        CntFP.mcntFPcolFColor(12) = gcolF表示
+        CntFP.mcntFPintF_FUNC(F表示) = False
+        CntFP.mcntFPstrL_NAME(F表示) = "F" & F表示
+        CntFP.mcntFPstrB_NAME(F表示) = "表示"
+        CntFP.mcntFPcolBColor(F表示) = gcolB表示
+        CntFP.mcntFPcolFColor(F表示) = gcolF表示
 
         CntFP.cntsubFP_Disp(1)
 
@@ -625,7 +624,7 @@ Public Class Frm週間SKU分析
                 ' Only the sales column of each pair is drawn in blue. The other two keep the
                 ' normal text colour.
                 .Cells(LintStart, 0).DisabledForeColor = Color.Blue
-                .Cells(LintStart, 0, LintStart + 2, 0).SetBorder(New GrapeCity.Win.ElTabelle.BorderLine(SystemColors.ControlText, CType(7, GrapeCity.Win.ElTabelle.BorderLineStyle)), CType(63, GrapeCity.Win.ElTabelle.Borders))
+                .Cells(LintStart, 0, LintStart + 2, 0).SetBorder(New GrapeCity.Win.ElTabelle.BorderLine(SystemColors.ControlText, GrapeCity.Win.ElTabelle.BorderLineStyle.Thin), GrapeCity.Win.ElTabelle.Borders.All)
 
             Next
 

@@ -78,17 +78,17 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
         CntFP.mcntFP_Init()
         CntFP.mcntFPintF_FUNC(0) = True
         'Fkey-1
-        CntFP.mcntFPintF_FUNC(1) = True
-        CntFP.mcntFPstrL_NAME(1) = "F" & 1
-        CntFP.mcntFPstrB_NAME(1) = "戻る"
-        CntFP.mcntFPcolBColor(1) = System.Drawing.Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = System.Drawing.Color.Black
+        CntFP.mcntFPintF_FUNC(F終了) = True
+        CntFP.mcntFPstrL_NAME(F終了) = "F" & F終了
+        CntFP.mcntFPstrB_NAME(F終了) = "戻る"
+        CntFP.mcntFPcolBColor(F終了) = System.Drawing.Color.LightCoral
+        CntFP.mcntFPcolFColor(F終了) = System.Drawing.Color.Black
         'Fkey-3
-        CntFP.mcntFPintF_FUNC(3) = False
-        CntFP.mcntFPstrL_NAME(3) = "F" & 3
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = System.Drawing.Color.LightPink
-        CntFP.mcntFPcolFColor(3) = System.Drawing.Color.Red
+        CntFP.mcntFPintF_FUNC(F中止) = False
+        CntFP.mcntFPstrL_NAME(F中止) = "F" & F中止
+        CntFP.mcntFPstrB_NAME(F中止) = "中止"
+        CntFP.mcntFPcolBColor(F中止) = System.Drawing.Color.LightPink
+        CntFP.mcntFPcolFColor(F中止) = System.Drawing.Color.Red
 
         'Fkey-5
         CntFP.mcntFPintF_FUNC(F印刷) = True
@@ -456,7 +456,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
         ' its empty designer text.
         If Len(DirectCast(gFrmプリント範囲.txt品番From, System.Windows.Forms.TextBox).Text.TrimEnd) = 0 And _
            (Len(DirectCast(gFrmプリント範囲.txt品番to, System.Windows.Forms.TextBox).Text.TrimEnd) = 0 Or _
-            gudt項目Data(16).mintToTxtFlag = 0) Then
+            gudt項目Data(C_品番).mintToTxtFlag = 0) Then
             If Mid(strTmpNM, Len(strTmpNM), 1) = "," Then
                 ' For example, "衣料," becomes "衣料,合計" and "衣料" also becomes "衣料,合計".
                 lbl選択アイテム.Text = strTmpNM & "合計"

@@ -447,9 +447,9 @@ Partial Public Class mFrmSK5104
             .CntFP.cntsubFP_Disp(6)
             ' Default radio and check selections must be set before ShowDialog so the dialog opens
             ' with them.
-            .gudtラジオボックス項目Data(1).mblnchkNm1_Chk = True
-            .gudtラジオボックス項目Data(2).mblnchkNm1_Chk = True
-            .gudtラジオボックス項目Data(3).mblnchkNm2_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ1).mblnchkNm1_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm1_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ3).mblnchkNm2_Chk = True
             'コマンドの読込み
             Call subCommand_処理()
             '全部門  Freeflag取得
@@ -468,7 +468,7 @@ Partial Public Class mFrmSK5104
         ' the leading number: "12ab" gives 12 and "abc" gives 0.
         If gudtCommandData(1).mstrConnand = "" Then
             '引継ぎデータなし
-            gint処理タイプ = 0
+            gint処理タイプ = C_基本
         Else
             '引継ぎデータあり
             gint処理タイプ = Val(gudtCommandData(1).mstrConnand)

@@ -623,7 +623,7 @@ Partial Public Class mFrmSK5104
             .CntFP.cntsubFP_Disp(5)
 
             Select Case e
-                Case 17
+                Case C_F設定
                     '設定
                     Dim FrmSK5104_設定 As New FrmSK5104_設定
 
@@ -633,13 +633,13 @@ Partial Public Class mFrmSK5104
 
                     .CntFP.cntsubFP_Disp(1)
 
-                Case 1
+                Case C_F終了
                     ' The staff value is copied from the range form before it closes.
                     glngIni担当者 = .glngIni担当者
                     .Close()
                     Me.Close()
 
-                Case 12
+                Case C_F実行
                     '実行
                     If fnc実行条件チェック() Then
                         If Fncデータ取得実行() Then
@@ -699,7 +699,7 @@ Partial Public Class mFrmSK5104
         mintTENPO_Max = gFrmプリント範囲.gFrm店舗選択.mintTenpo_Max
 
         ' A flag of 1 skips the store check, and the function returns True.
-        If gudt項目Data(1).mintFlag = 1 Then
+        If gudt項目Data(C_店舗).mintFlag = 1 Then
             '対象は無し
         Else
             intSetcount = 0
@@ -746,7 +746,7 @@ Partial Public Class mFrmSK5104
 
         mintBUMON_Max = gFrmプリント範囲.gFrm部門選択.mintBumon_Max
 
-        If gudt項目Data(6).mintFlag = 1 Then
+        If gudt項目Data(C_部門).mintFlag = 1 Then
             '対象は無し
         Else
             intSetcount = 0

@@ -286,7 +286,7 @@ Partial Public Class mFrmSK5104
 		With gFrmプリント範囲
 			' Store setting 99999 goes through free store selection unless flag 1 is set.
 			If gintIni処理店舗 = 99999 Then
-				If .gudt項目Data(1).mintFlag = 1 Then
+				If .gudt項目Data(C_店舗).mintFlag = 1 Then
 					.txt店舗From.Focus()
 				Else
 					.txt年月日From.Focus()

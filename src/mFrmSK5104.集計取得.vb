@@ -30,7 +30,7 @@ Partial Public Class mFrmSK5104
         End If
         ' Entry 16 keeps its initial range as text (the upper bound trimmed). Every other entry
         ' keeps it as numbers.
-        If intI = 16 Then
+        If intI = C_品番 Then
             gudt項目Data(intIndex).mstrInitFrom = strData(13)
             gudt項目Data(intIndex).mstrInitTo = strData(14).Trim
         Else

@@ -11,14 +11,14 @@ Partial Public Class mFrmSK5104
         Dim objForm As Frm集計明細.mFrm集計明細 = gFrm集計明細
 
         '店舗(コード) 
-        If gudt項目Data(1).mintFlag <> 0 Then       '項目にある？、XML出力のときのみ必要
+        If gudt項目Data(C_店舗).mintFlag <> 0 Then       '項目にある？、XML出力のときのみ必要
 
             ' Any value other than 99999 ignores the user's store choice and pins the filter to
             ' that one store, with From and To both set to it.
             If gintIni処理店舗 = 99999 Then
                 ' Flag 10 or 11 takes the store list ticked on the selection screen; any other
                 ' non-zero flag takes the typed From/To range.
-                If gudt項目Data(1).mintFlag = 10 Or gudt項目Data(1).mintFlag = 11 Then   '固定項目
+                If gudt項目Data(C_店舗).mintFlag = 10 Or gudt項目Data(C_店舗).mintFlag = 11 Then   '固定項目
                     '左辺にある項目
 
                     '2012/02/09 店舗選択へ変更 start---------------------------------------------
@@ -51,8 +51,8 @@ Partial Public Class mFrmSK5104
         End If
 
         '部門(コード)
-        If gudt項目Data(6).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
-            If gudt項目Data(6).mintFlag = 10 Or gudt項目Data(6).mintFlag = 11 Then '固定項目
+        If gudt項目Data(C_部門).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
+            If gudt項目Data(C_部門).mintFlag = 10 Or gudt項目Data(C_部門).mintFlag = 11 Then '固定項目
                 Call sub部門_範囲_To_集計()
             Else
                 ' A full range writes nothing, so gPara基本(6) keeps whatever it held before. This
@@ -62,7 +62,7 @@ Partial Public Class mFrmSK5104
                     objForm.gPara基本(6).blnWhereFlag = True  'Where
                     ' With mintToTxtFlag 1 the To box is used. Otherwise the From value is used as
                     ' both ends, so From 12 filters 12 to 12 only.
-                    If gudt項目Data(6).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                         objForm.gPara基本(6).lngFrom = gFrmプリント範囲.txt部門From.Text
                         objForm.gPara基本(6).lngTo = gFrmプリント範囲.txt部門To.Text
                     Else
@@ -74,7 +74,7 @@ Partial Public Class mFrmSK5104
 
         End If
 
-        If gudt項目Data(16).mintFlag = 1 Then  'コードのとき
+        If gudt項目Data(C_品番).mintFlag = 1 Then  'コードのとき
             ' This compares strings, not numbers. A blank From together with a To that sorts at or
             ' after fifteen "z" characters counts as the full product-number range. The stored
             ' From is not trimmed.
@@ -83,7 +83,7 @@ Partial Public Class mFrmSK5104
                 ' The flag sits in gPara基本(26), but the values go into gstrHINBANFrom/To as
                 ' strings, not into lngFrom/lngTo.
                 objForm.gPara基本(26).blnWhereFlag = True  'Where
-                If gudt項目Data(16).mintToTxtFlag = 1 Then
+                If gudt項目Data(C_品番).mintToTxtFlag = 1 Then
                     objForm.gstrHINBANFrom = gFrmプリント範囲.txt品番From.Text
                     objForm.gstrHINBANTo = gFrmプリント範囲.txt品番to.Text
                 Else
@@ -97,14 +97,14 @@ Partial Public Class mFrmSK5104
 
         '2012/02/24 EXCELマクロでパラメータとしてDWH出力するため追加(変数はバインド変数換えして帳票項目に反映) start
         '季節(コード) 
-        If gudt項目Data(19).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
-            If gudt項目Data(19).mintFlag = 10 Or gudt項目Data(19).mintFlag = 11 Then '固定項目
+        If gudt項目Data(C_季節).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
+            If gudt項目Data(C_季節).mintFlag = 10 Or gudt項目Data(C_季節).mintFlag = 11 Then '固定項目
                 Call sub季節_範囲_To_集計()
             Else
                 If CLng(gFrmプリント範囲.txt季節From.Text) = 0 And CLng(gFrmプリント範囲.txt季節To.Text) >= 999 Then
                 Else
                     objForm.gPara基本(29).blnWhereFlag = True  'Where
-                    If gudt項目Data(19).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_季節).mintToTxtFlag = 1 Then
                         objForm.gPara基本(29).lngFrom = gFrmプリント範囲.txt季節From.Text
                         objForm.gPara基本(29).lngTo = gFrmプリント範囲.txt季節To.Text
                     Else
@@ -120,7 +120,7 @@ Partial Public Class mFrmSK5104
 
 
         '年月日接続 2012/04/11
-        If gudt項目Data(20).mintFlag = 1 Then  ' 接続項目含む
+        If gudt項目Data(C_年月日).mintFlag = 1 Then  ' 接続項目含む
             ' Slashes are removed before CLng, so text in yyyy/MM/dd form becomes the eight-digit
             ' number yyyyMMdd. From 0 with To 999 or more counts as no date filter.
             If CLng(Replace(CStr(gFrmプリント範囲.txt年月日From.Text), "/", "")) = 0 And CLng(Replace(CStr(gFrmプリント範囲.txt年月日To.Text), "/", "")) >= 999 Then
@@ -145,10 +145,10 @@ Partial Public Class mFrmSK5104
         Dim objForm As Frm集計明細.mFrm集計明細 = gFrm集計明細
 
         '店舗(コード) 
-        If gudt項目Data(1).mintFlag <> 0 Then       '項目にある？、XML出力のときのみ必要
+        If gudt項目Data(C_店舗).mintFlag <> 0 Then       '項目にある？、XML出力のときのみ必要
 
             If gintIni処理店舗 = 99999 Then
-                If gudt項目Data(1).mintFlag = 10 Or gudt項目Data(1).mintFlag = 11 Then   '固定項目
+                If gudt項目Data(C_店舗).mintFlag = 10 Or gudt項目Data(C_店舗).mintFlag = 11 Then   '固定項目
                     '左辺にある項目
 
                     '2012/02/09 店舗選択へ変更 start---------------------------------------------
@@ -176,14 +176,14 @@ Partial Public Class mFrmSK5104
         End If
 
         '部門(コード)
-        If gudt項目Data(6).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
-            If gudt項目Data(6).mintFlag = 10 Or gudt項目Data(6).mintFlag = 11 Then '固定項目
+        If gudt項目Data(C_部門).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
+            If gudt項目Data(C_部門).mintFlag = 10 Or gudt項目Data(C_部門).mintFlag = 11 Then '固定項目
                 Call sub部門_範囲_To_集計()
             Else
                 If CLng(gFrmプリント範囲.txt部門From.Text) = 0 And CLng(gFrmプリント範囲.txt部門To.Text) >= 9999 Then
                 Else
                     objForm.gPara基本(6).blnWhereFlag = True  'Where
-                    If gudt項目Data(6).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                         objForm.gPara基本(6).lngFrom = gFrmプリント範囲.txt部門From.Text
                         objForm.gPara基本(6).lngTo = gFrmプリント範囲.txt部門To.Text
                     Else
@@ -197,14 +197,14 @@ Partial Public Class mFrmSK5104
 
         '2012/02/24 EXCELマクロでパラメータとしてDWH出力するため追加(変数はバインド変数換えして帳票項目に反映) start
         '季節(コード) 
-        If gudt項目Data(19).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
-            If gudt項目Data(19).mintFlag = 10 Or gudt項目Data(19).mintFlag = 11 Then '固定項目
+        If gudt項目Data(C_季節).mintFlag <> 0 Then '項目にある？、XML出力のときのみ必要
+            If gudt項目Data(C_季節).mintFlag = 10 Or gudt項目Data(C_季節).mintFlag = 11 Then '固定項目
                 Call sub季節_範囲_To_集計()
             Else
                 If CLng(gFrmプリント範囲.txt季節From.Text) = 0 And CLng(gFrmプリント範囲.txt季節To.Text) >= 999 Then
                 Else
                     objForm.gPara基本(29).blnWhereFlag = True  'Where
-                    If gudt項目Data(19).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_季節).mintToTxtFlag = 1 Then
                         objForm.gPara基本(29).lngFrom = gFrmプリント範囲.txt季節From.Text
                         objForm.gPara基本(29).lngTo = gFrmプリント範囲.txt季節To.Text
                     Else
