@@ -517,20 +517,20 @@ Namespace Frmプリント範囲
 
         ''' <summary>Shift+F1：担当者を打ち、担当者マスターにあれば glngIni担当者 とヘッダーを変える。</summary>
         Private Sub sub担当者変更()
-            Dim str As String = InputBox("担当者コードを入力してください。", "担当者", Format(glngIni担当者, "00000")).Trim
-            If str = "" Then Exit Sub
-            Dim obj As Object = Nothing
-            If IsNumeric(str) AndAlso mcnnMate IsNot Nothing Then
+            Dim str担当者 As String = InputBox("担当者コードを入力してください。", "担当者", Format(glngIni担当者, "00000")).Trim
+            If str担当者 = "" Then Exit Sub
+            Dim obj担当者名 As Object = Nothing
+            If IsNumeric(str担当者) AndAlso mcnnMate IsNot Nothing Then
                 Dim cmd As New OracleCommand("SELECT nm FROM tanto WHERE kaisya = :kaisya AND tanto = :tanto", mcnnMate)
                 cmd.Parameters.AddWithValue(":kaisya", FncKaisya())
-                cmd.Parameters.AddWithValue(":tanto", CInt(str))
-                obj = cmd.ExecuteScalar()
+                cmd.Parameters.AddWithValue(":tanto", CInt(str担当者))
+                obj担当者名 = cmd.ExecuteScalar()
             End If
-            If obj Is Nothing OrElse IsDBNull(obj) Then
+            If obj担当者名 Is Nothing OrElse IsDBNull(obj担当者名) Then
                 MsgBox("担当者が登録されていません。")
                 Exit Sub
             End If
-            glngIni担当者 = CLng(str)
+            glngIni担当者 = CLng(str担当者)
             CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "00000")
             CntHP.mcntHP_Disp()
         End Sub

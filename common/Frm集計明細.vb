@@ -226,7 +226,7 @@ Namespace Frm集計明細
             Dim lstG As New List(Of String())  '{名前, 式} をグループ順に
             Dim lstM As New List(Of String())  '{列名, ソース, 式, 集計, 既定値}
             Dim blnSrc As New Dictionary(Of String, Boolean)
-            Dim strPara As String
+            Dim strGroupBy As String
 
             sub設定取得()
             cmd.Connection = gcnnMate
@@ -279,8 +279,7 @@ Namespace Frm集計明細
                 Next
                 For Each d In lst明細
                     For Each src In mstrソース.Select(Function(s) s.Split(","c)(0))
-                        Dim strSrc = src
-                        Dim strE = String.Join(" + ", lst内訳.Where(Function(a) a(2) = strSrc).Select(Function(a) ":w" & a(0) & " * " & Fnc値(a, d)))
+                        Dim strE = String.Join(" + ", lst内訳.Where(Function(a) a(2) = src).Select(Function(a) ":w" & a(0) & " * " & Fnc値(a, d)))
                         If strE <> "" Then lstM.Add({"TOT1_" & d(1), src, strE, "SUM", "0"})
                     Next
                 Next
@@ -306,9 +305,8 @@ Namespace Frm集計明細
                     sb.Append(If(blnTJ And g(1) = "x.hdate", "0", g(1))).Append(" AS ").Append(g(0)).Append(", ")
                 Next
                 For Each c In lst列
-                    Dim strC = c
-                    Dim lstE = lstM.Where(Function(a) a(0) = strC AndAlso a(1) = src(0)).Select(Function(a) a(2)).ToList
-                    Dim strNone = If(lstM.First(Function(a) a(0) = strC)(3) = "SUM", "CAST(0 AS numeric)", "NULL")
+                    Dim lstE = lstM.Where(Function(a) a(0) = c AndAlso a(1) = src(0)).Select(Function(a) a(2)).ToList
+                    Dim strNone = If(lstM.First(Function(a) a(0) = c)(3) = "SUM", "CAST(0 AS numeric)", "NULL")
                     sb.Append(If(lstE.Count = 0, strNone, String.Join(" + ", lstE))).Append(" AS ").Append(c).Append(", ")
                 Next
                 sb.Length -= 2
@@ -332,16 +330,15 @@ Namespace Frm集計明細
                 sbO.Append(g(0)).Append(", ")
             Next
             For Each c In lst列
-                Dim strC = c
-                Dim aM = lstM.First(Function(a) a(0) = strC)
+                Dim aM = lstM.First(Function(a) a(0) = c)
                 sbO.Append("COALESCE(").Append(aM(3)).Append("(").Append(c).Append("), ").Append(aM(4)).Append(") AS ").Append(c).Append(", ")
             Next
             sbO.Length -= 2
             If lstSel.Count = 0 Then lstSel.Add("SELECT 1 WHERE FALSE")
             sbO.Append(" FROM (").Append(String.Join(" UNION ALL ", lstSel)).Append(") q")
             If lstG.Count > 0 Then
-                strPara = String.Join(", ", lstG.Select(Function(g) g(0)))
-                sbO.Append(" GROUP BY ").Append(strPara).Append(" ORDER BY ").Append(strPara)
+                strGroupBy = String.Join(", ", lstG.Select(Function(g) g(0)))
+                sbO.Append(" GROUP BY ").Append(strGroupBy).Append(" ORDER BY ").Append(strGroupBy)
             End If
             cmd.CommandText = sbO.ToString
             Return cmd

@@ -595,10 +595,8 @@ Public Class Frm店舗SKU分析
 
         gdtb店TENPO.Rows.Add(dtr)
 
-        Dim gFrm店舗選択 As Frm店舗選択.mFrm店舗選択
         Dim gdtr1 As DataRow
 
-        gFrm店舗選択 = gFrmプリント範囲.gFrm店舗選択
         TEMP_CNT = 0
         For S_CNT = 0 To maxCNT - 1
             If gFrmプリント範囲.gFrm店舗選択.mudtTENPO_SET(S_CNT).blnTSEL = True Then
@@ -621,8 +619,6 @@ Public Class Frm店舗SKU分析
                 gdtb店TENPO.Rows.Add(dtr)
             End If
         Next
-
-        gFrm店舗選択 = Nothing
 
     End Sub
 

@@ -40,8 +40,6 @@ Public Class Frm週間SKU分析
 
     Private Sub Frm週間SKU分析_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Dim LobjKAs(0) As GrapeCity.Win.ElTabelle.MKeyAction
-
         ' The detail grid stays hidden until Sub明細_main has built its columns and rows.
         mrs明細.Visible = False
     End Sub
@@ -472,8 +470,6 @@ Public Class Frm週間SKU分析
     End Sub
     Private Sub subgdtb週COLOR_Init()
 
-        Dim LdtbColumns As DataColumn
-
         gdtb週COLOR = New DataTable
         gdtb週COLOR.Clear()
 
@@ -499,12 +495,11 @@ Public Class Frm週間SKU分析
     End Sub
     Private Sub subgdtb週明細_Init()
 
-        Dim LdtbColumns As DataColumn
         Dim LdtbRow As DataRow
 
         gdtb週明細 = New DataTable
         gdtb週明細.Clear()
-        LdtbColumns = gdtb週明細.Columns.Add("TITLE", GetType(String))
+        gdtb週明細.Columns.Add("TITLE", GetType(String))
         gdtb週明細.Columns.Item("TITLE").DefaultValue = ""
         gdtb週明細.Columns.Add("U_00", GetType(Decimal))
         gdtb週明細.Columns.Item("U_00").DefaultValue = 0
@@ -696,7 +691,6 @@ Public Class Frm週間SKU分析
         'ＣＳＶファイル出力処理
 
         Dim LstrWorkName As String
-        Dim LstrFileName As String
         Dim LintWork As Integer
 
         LstrWorkName = gFrm週間SKU分析.CntHP.mcntHP_NAME(0)
@@ -722,7 +716,6 @@ Public Class Frm週間SKU分析
             .mstrCSV_Write_Filter_Chk = ".CSV"
             .pfcCSV_Write_Main()     'CSV書き出し処理
 
-            LstrFileName = .mstrCSV_Write_File_Name    'CSVファイルパス名
             LintWork = .mintCSV_Write_Status     '制御値
 
             ' Status 0 continues with the writes, 1 and 2 show their own messages, and any other
@@ -894,10 +887,8 @@ Public Class Frm週間SKU分析
     Private Function fncCSV_Write_Item() As Boolean
 
         Dim blnRet As Boolean
-        Dim LstrOutBuf As String
 
         blnRet = True
-        LstrOutBuf = ""
         '見出しタイトル行書き込み
         If FncItem_Head_Write() Then
             '商品行書き込み      
@@ -914,7 +905,6 @@ Public Class Frm週間SKU分析
         Dim LblnRtn As Boolean
         Dim LintI As Integer
         Dim LdtbRow As DataRow
-        Dim LstrWORK As String
         Dim LstrIOUT As String
         Dim LstrIOUTCODE As String
         Dim LstrIN As String
@@ -1013,7 +1003,6 @@ Public Class Frm週間SKU分析
     Private Function subPDF週_Out() As Integer
 
         Dim LstrWorkName As String
-        Dim LstrFileName As String
         Dim LintWork As Integer
 
         LstrWorkName = gFrm週間SKU分析.CntHP.mcntHP_NAME(0)
@@ -1032,7 +1021,6 @@ Public Class Frm週間SKU分析
             ' whether to open the print dialog.
             .pfcCSV_Write_Main()     'CSV書き出し処理
 
-            LstrFileName = .mstrCSV_Write_File_Name    'CSVファイルパス名
             LintWork = .mintCSV_Write_Status     '制御値
 
             If LintWork = 0 Then                           '制御値が０（ＯＫ）

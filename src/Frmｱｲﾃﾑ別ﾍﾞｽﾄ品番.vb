@@ -230,8 +230,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                     ' Printing runs only when the save dialog returned status 0, meaning a file
                     ' path was chosen. A missing name, a cancel or an error shows a footer message
                     ' and prints nothing.
-                    Dim er As Integer = subPDFアイテム_Out()
-                    If er = 0 Then
+                    If subPDFアイテム_Out() = 0 Then
                         '印刷設定
                         gintPrintType = 3
                         frm.ShowDialog()
@@ -269,10 +268,8 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
     ''' sorting. gSelRow must be set before the shared weekly analysis form is shown.
     ''' </summary>
     Private Sub mrs表1明細_CellClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.MClickEventArgs) Handles mrs明細.CellClick
-        Dim frmtmp As Frm週間SKU分析 = gFrm週間SKU分析
         gSelRow = gdtb品番.Rows(mrs明細.ActiveMRowIndex)
-        frmtmp.ShowDialog()
-        frmtmp = Nothing
+        gFrm週間SKU分析.ShowDialog()
 
     End Sub
 
@@ -436,8 +433,8 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
     ''' </summary>
     Private Sub sub画面初期化()
 
-        Dim intSS季節 As Integer = CInt(DirectCast(gFrmプリント範囲.txt季節From, System.Windows.Forms.TextBox).Text)
-        Dim intSE季節 As Integer = CInt(DirectCast(gFrmプリント範囲.txt季節To, System.Windows.Forms.TextBox).Text)
+        Dim intSS季節 As Integer = CInt(gFrmプリント範囲.txt季節From.Text)
+        Dim intSE季節 As Integer = CInt(gFrmプリント範囲.txt季節To.Text)
 
         '選択店舗
         Dim strTmpNM As String
@@ -454,8 +451,8 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
         strTmpNM = gFrmプリント範囲.lbl部門NmFrom.Text
         ' The item label is filled only when no part number range is in use. Otherwise it keeps
         ' its empty designer text.
-        If Len(DirectCast(gFrmプリント範囲.txt品番From, System.Windows.Forms.TextBox).Text.TrimEnd) = 0 And _
-           (Len(DirectCast(gFrmプリント範囲.txt品番to, System.Windows.Forms.TextBox).Text.TrimEnd) = 0 Or _
+        If Len(gFrmプリント範囲.txt品番From.Text.TrimEnd) = 0 And _
+           (Len(gFrmプリント範囲.txt品番to.Text.TrimEnd) = 0 Or _
             gudt項目Data(C_品番).mintToTxtFlag = 0) Then
             If Mid(strTmpNM, Len(strTmpNM), 1) = "," Then
                 ' For example, "衣料," becomes "衣料,合計" and "衣料" also becomes "衣料,合計".
@@ -500,17 +497,17 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
 
 
         '指定順位
-        If CInt(Val(DirectCast(gFrmプリント範囲.txtレポートFrom, System.Windows.Forms.TextBox).Text)) = 0 Then
+        If CInt(Val(gFrmプリント範囲.txtレポートFrom.Text)) = 0 Then
             lbl指定順位.Text = "なし"
         Else
-            lbl指定順位.Text = DirectCast(gFrmプリント範囲.txtレポートFrom, System.Windows.Forms.TextBox).Text & "位まで表示"
+            lbl指定順位.Text = gFrmプリント範囲.txtレポートFrom.Text & "位まで表示"
         End If
 
         '基準日日付
-        lbl基準日Date.Text = DirectCast(gFrmプリント範囲.txt日付From, System.Windows.Forms.TextBox).Text
+        lbl基準日Date.Text = gFrmプリント範囲.txt日付From.Text
         '店頭投入日
-        lbl店頭F.Text = DirectCast(gFrmプリント範囲.txt年月日From, System.Windows.Forms.TextBox).Text
-        lbl店頭T.Text = DirectCast(gFrmプリント範囲.txt年月日To, System.Windows.Forms.TextBox).Text
+        lbl店頭F.Text = gFrmプリント範囲.txt年月日From.Text
+        lbl店頭T.Text = gFrmプリント範囲.txt年月日To.Text
 
     End Sub
 
@@ -524,7 +521,6 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
         '***************************
         '* 変数定義
         '***************************
-        Dim strWk_FIleNM As String
         Dim intCSV_Write_Status As Integer                 '戻り値
 
         Dim strPrintTitle As String
@@ -549,7 +545,6 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
             .mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
             .mstrCSV_Write_Filter_Chk = ".CSV"                              '書出しファイル拡張子チェック
             .pfcCSV_Write_Main()
-            strWk_FIleNM = .mstrCSV_Write_File_Name      '書出し先ファイル名(返却値）
             intCSV_Write_Status = .mintCSV_Write_Status
         End With
 
@@ -885,7 +880,6 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
         '***************************
         '* 変数定義
         '***************************
-        Dim strWk_FIleNM As String
         Dim intCSV_Write_Status As Integer                 '戻り値
 
         Dim strPrintTitle As String
@@ -905,7 +899,6 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
             .mstrCSV_Write_Filter = "PDFファイル(*.pdf)|*.PDF"
             .mstrCSV_Write_Filter_Chk = ".PDF"                              '書出しファイル拡張子チェック
             .pfcCSV_Write_Main()
-            strWk_FIleNM = .mstrCSV_Write_File_Name      '書出し先ファイル名(返却値）
             intCSV_Write_Status = .mintCSV_Write_Status
         End With
 

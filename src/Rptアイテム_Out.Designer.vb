@@ -388,13 +388,6 @@ Partial Public Class Rptアイテム_Out
     End Sub
 
     Private Sub RptSK5994_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
-        Dim Cnt As Integer
-        Cnt = gdtb品番.Columns.Count
-
-        Dim vBind(0) As Object 'SELECT用
-        Dim vWhere(0) As Object '取得条件設定用(preparestatement,execstatement用)
-        Dim intSwicth As Integer = 0
-
         If mintI > mintDitailMax - 1 Then
             eArgs.EOF = True
             Exit Sub
@@ -441,11 +434,6 @@ Partial Public Class Rptアイテム_Out
     End Sub
 
     Private Sub subHeader編集()
-        '------------------------------------------------
-        ' 変数宣言
-        '------------------------------------------------
-        Dim vWhere(0) As Object
-
         '------------------------------------------------
         ' コントロールに値を設定
         '------------------------------------------------

@@ -277,15 +277,9 @@ Public Class Rpt週_Out
         ' change no label, but they still read a colour row.
         For lintLoop = 1 To gint週Yoko_CO
             Dim mRow As DataRow
-            Dim strColor As String
-            Dim strSize As String
-            Dim strField As String
             ' gdtb週COLOR must hold at least gint週Yoko_CO rows. Row n-1 is read before the Select
             ' Case, so a short table throws here even for values of n above 10.
             mRow = gdtb週COLOR.Rows(lintLoop - 1)
-            strField = "U_" & Format(lintLoop, "00")
-            strColor = "S_" & Format(lintLoop, "00")
-            strSize = "Z_" & Format(lintLoop, "00")
             ' Loop value n fills heading column n+1, the same offset FetchData uses for the weekly
             ' figures, so each heading sits over its own data.
             Select Case lintLoop
@@ -388,8 +382,6 @@ Public Class Rpt週_Out
     Private Sub subCOLOR_Marge_Syori()
         Dim lintLoop As Integer
         Dim mintColor As Integer
-        Dim mintColorRow As Integer
-        mintColorRow = 0
         For lintLoop = 0 To gdtb週COLOR.Rows.Count - 1
             Dim mRow As DataRow
             mRow = gdtb週COLOR.Rows(lintLoop)
@@ -441,8 +433,6 @@ Public Class Rpt週_Out
                             Me.lblColor11.Visible = False
                     End Select
 
-                Else
-                    mintColorRow = lintLoop
                 End If
             End If
             ' The colour code is remembered only after the comparison above. Moved before it, each

@@ -517,8 +517,6 @@ Partial Public Class mFrmSK5104
     ''' </summary>
     Private Function FncSQL_write_Exec(ByVal strSQL As String) As Boolean
 
-        Dim l_intRtn As Integer
-
         Try
             With mcmdMate
                 .CommandType = CommandType.Text
@@ -528,7 +526,7 @@ Partial Public Class mFrmSK5104
             '****トランザクション追加**************************************************************
             mcmdMate.Transaction = mtrnOracle
             '****************************************************************************************
-            l_intRtn = mcmdMate.ExecuteNonQuery()
+            mcmdMate.ExecuteNonQuery()
             FncSQL_write_Exec = True
 
         Catch ex As Exception

@@ -12,8 +12,6 @@ Partial Public Class mFrmSK5104
     '*********************************************************************************
     Private Sub sub品番DataTable_Set()
 
-        Dim mintI As Integer
-
         gdtb品番.Clear()
 
         '各IDの定義
@@ -103,8 +101,6 @@ Partial Public Class mFrmSK5104
     '	備考		: 
     '*********************************************************************************
     Private Sub sub色別DataTable_Set()
-
-        Dim mintI As Integer
 
         gdtb色別.Clear()
 
@@ -196,8 +192,6 @@ Partial Public Class mFrmSK5104
     '*********************************************************************************
     Private Sub sub店別DataTable_Set()
 
-        Dim mintI As Integer
-
         gdtb店別.Clear()
 
         '各IDの定義
@@ -240,8 +234,6 @@ Partial Public Class mFrmSK5104
     '	備考		: 
     '*********************************************************************************
     Private Sub subHINBANDataTable_Set()
-
-        Dim mintI As Integer
 
         gdtbHINBAN.Clear()
 
@@ -291,7 +283,6 @@ Partial Public Class mFrmSK5104
         Dim changeRow As DataRowView
         Dim mintCnt As Integer
         Dim drow As DataRow
-        Dim intShukeiKbn As Integer
 
         ' The result starts True, and each gated step runs only while it is still True. The first
         ' failure therefore skips every later gated step.
@@ -707,7 +698,7 @@ Partial Public Class mFrmSK5104
 
             ' Only the first mintTenpo_Max entries are counted. A maximum of 0 gives a count of 0
             ' and the not-selected message.
-            For intI = 0 To CInt(mintTENPO_Max - 1)
+            For intI = 0 To mintTENPO_Max - 1
                 If gFrmプリント範囲.gFrm店舗選択.mudtTENPO_SET(intI).blnTSEL = True Then
                     intSetcount = intSetcount + 1
                 End If
@@ -750,7 +741,7 @@ Partial Public Class mFrmSK5104
             '対象は無し
         Else
             intSetcount = 0
-            For intI = 0 To CInt(mintBUMON_Max - 1)
+            For intI = 0 To mintBUMON_Max - 1
                 If gFrmプリント範囲.gFrm部門選択.mudtBUMON_SET(intI).blnBSEL = True Then
                     intSetcount = intSetcount + 1
                 End If

@@ -233,12 +233,10 @@ Partial Public Class mFrmSK5104
 
 	End Sub
 	'------------------------------------------------------------------------------------------------
-	Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-		' The row must split into at least 31 fields, or strData(30) throws. intI must be
+	Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intCNT As Integer)
+		' The row must split into at least 31 fields, or strData(30) throws. intCNT must be
 		' within the bounds of gudtチェックボックス項目Data. CInt throws on text that is not numeric,
 		' for example a blank position. CBool reads "0" as False and "1" as True.
-		Dim intCNT As Integer = intI
-
 		gudtチェックボックス項目Data(intCNT).mintFlag = CInt(strData(1))
 		gudtチェックボックス項目Data(intCNT).mstrGbxNm = strData(2)
 		gudtチェックボックス項目Data(intCNT).mintLocationX = CInt(strData(3))
@@ -280,11 +278,9 @@ Partial Public Class mFrmSK5104
 
 	End Sub
 	'------------------------------------------------------------------------------------------------
-	Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
+	Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intCNT As Integer)
 		' This uses the same field layout and bounds rules as subチェックボックス定義変換処理, filling
 		' gudtラジオボックス項目Data instead.
-		Dim intCNT As Integer = intI
-
 		gudtラジオボックス項目Data(intCNT).mintFlag = CInt(strData(1))
 		gudtラジオボックス項目Data(intCNT).mstrGbxNm = strData(2)
 		gudtラジオボックス項目Data(intCNT).mintLocationX = CInt(strData(3))

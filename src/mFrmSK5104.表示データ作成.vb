@@ -1,6 +1,3 @@
-Imports GrapeCity.Win.MultiRow                      ' MultiRow
-Imports GrapeCity.Win.MultiRow.InputMan             ' MultiRowの入力マン(L:55)
-Imports GrapeCity.Win.MultiRow.Design
 Imports System.Data.SqlTypes
 
 Partial Public Class mFrmSK5104
@@ -88,7 +85,7 @@ Partial Public Class mFrmSK5104
 		End If
 		RowAdd("仕入金額") = CDec(RowMain("S_UKEI"))
 		RowAdd("売上金額") = CDec(RowMain("U_URKEI"))
-		RowAdd("粗利金額") = CDec(CDec(RowMain("U_URKEI")) - CDec(RowMain("U_DKEI")))
+		RowAdd("粗利金額") = CDec(RowMain("U_URKEI")) - CDec(RowMain("U_DKEI"))
 		' Turnover is stock over sales, scaled to the period type. For example, stock 120 and
 		' sales 40 give 3.0 for type 1 and 21.0 for type 2. Any other type leaves the column
 		' unset.
@@ -103,7 +100,7 @@ Partial Public Class mFrmSK5104
 				Case 3
 					' Characters 7 to 8 of the end date are the day when the value is eight digits
 					' in yyyyMMdd form. A value ending in 30 multiplies by 30.
-					RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * Convert.ToDouble(CDec(Mid(gintE_Date.ToString, 7, 2))), "#0.0"))
+					RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * CDec(Mid(gintE_Date.ToString, 7, 2)), "#0.0"))
 			End Select
 		End If
 		' Sell-through is (purchased - stock) / purchased. For example, 200 and 50 give 75.0. It
@@ -157,7 +154,7 @@ Partial Public Class mFrmSK5104
 			End If
 			RowAdd("仕入金額") = CDec(RowMain("S_UKEI"))
 			RowAdd("売上金額") = CDec(RowMain("U_URKEI"))
-			RowAdd("粗利金額") = CDec(CDec(RowMain("U_URKEI")) - CDec(RowMain("U_DKEI")))
+			RowAdd("粗利金額") = CDec(RowMain("U_URKEI")) - CDec(RowMain("U_DKEI"))
 			If CInt(RowMain("U_KOSU")) <= 0 Or CInt(RowMain("Z_KOSU")) <= 0 Then
 				RowAdd("回転点数") = 0
 			Else
@@ -167,7 +164,7 @@ Partial Public Class mFrmSK5104
 					Case 2
 						RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * 7, "#0.0"))
 					Case 3
-						RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * Convert.ToDouble(CDec(Mid(gintE_Date.ToString, 7, 2))), "#0.0"))
+						RowAdd("回転点数") = CDec(Format(CInt(RowMain("Z_KOSU")) / CInt(RowMain("U_KOSU")) * CDec(Mid(gintE_Date.ToString, 7, 2)), "#0.0"))
 				End Select
 			End If
 			If CInt(RowMain("S_KOSU")) <= 0 Or CInt(RowMain("S_KOSU")) - CInt(RowMain("Z_KOSU")) <= 0 Then
@@ -255,7 +252,7 @@ Partial Public Class mFrmSK5104
 			strFINDKEY(1) = intメーカー
 			strFINDKEY(2) = str品番
 			' Find needs gdtbMain's primary key to be these three columns in this order.
-			Row = gdtbMain.Rows.Find((strFINDKEY))
+			Row = gdtbMain.Rows.Find(strFINDKEY)
 			If Row Is Nothing Then
 				Row = gdtbMain.NewRow()
 				Row("BUMON") = int部門

@@ -5,11 +5,7 @@ Partial Public Class mFrmSK5104
     ''' strData(0) is not read, and indexes 1 to 18 must exist. Numeric fields convert implicitly,
     ''' so a non-numeric value throws.
     ''' </summary>
-    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-
-        Dim intIndex As Integer
-
-        intIndex = intI
+    Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intIndex As Integer)
 
         gudt項目Data(intIndex).mstrName = strData(1)
         gudt項目Data(intIndex).mintFlag = strData(2)
@@ -30,7 +26,7 @@ Partial Public Class mFrmSK5104
         End If
         ' Entry 16 keeps its initial range as text (the upper bound trimmed). Every other entry
         ' keeps it as numbers.
-        If intI = C_品番 Then
+        If intIndex = C_品番 Then
             gudt項目Data(intIndex).mstrInitFrom = strData(13)
             gudt項目Data(intIndex).mstrInitTo = strData(14).Trim
         Else
@@ -71,11 +67,7 @@ Partial Public Class mFrmSK5104
     ''' <summary>
     ''' Reads header names 1 to 30 from strData(1) to strData(30). strData(0) is not read.
     ''' </summary>
-    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-
-        Dim intIndex As Integer
-
-        intIndex = intI
+    Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intIndex As Integer)
 
         gudt帳票ヘッダー項目Data(intIndex).mstrHeaderNm1 = strData(1)
         gudt帳票ヘッダー項目Data(intIndex).mstrHeaderNm2 = strData(2)
@@ -162,8 +154,6 @@ Partial Public Class mFrmSK5104
     ''' </summary>
     Private Function FncTANAKAN_Data_Set() As Boolean
 
-        Dim strWHERE As String
-
         FncTANAKAN_Data_Set = True
 
         With gFrm集計明細
@@ -192,8 +182,6 @@ Partial Public Class mFrmSK5104
             Call sub集計明細_共通項目作成_1()
 
             .ShowDialog()
-
-            strWHERE = .mstrSQL_Where
 
             ' Counted before the cancel check, so it is also set when the dialog is cancelled.
             mintSyohn_Co = .gudtOutTable_1.Rows.Count

@@ -78,7 +78,7 @@ Partial Public Class mFrmSK5104
             ' This compares strings, not numbers. A blank From together with a To that sorts at or
             ' after fifteen "z" characters counts as the full product-number range. The stored
             ' From is not trimmed.
-            If CStr(gFrmプリント範囲.txt品番From.Text).Trim = "" And CStr(gFrmプリント範囲.txt品番to.Text) >= "zzzzzzzzzzzzzzz" Then
+            If gFrmプリント範囲.txt品番From.Text.Trim = "" And gFrmプリント範囲.txt品番to.Text >= "zzzzzzzzzzzzzzz" Then
             Else
                 ' The flag sits in gPara基本(26), but the values go into gstrHINBANFrom/To as
                 ' strings, not into lngFrom/lngTo.
@@ -123,7 +123,7 @@ Partial Public Class mFrmSK5104
         If gudt項目Data(C_年月日).mintFlag = 1 Then  ' 接続項目含む
             ' Slashes are removed before CLng, so text in yyyy/MM/dd form becomes the eight-digit
             ' number yyyyMMdd. From 0 with To 999 or more counts as no date filter.
-            If CLng(Replace(CStr(gFrmプリント範囲.txt年月日From.Text), "/", "")) = 0 And CLng(Replace(CStr(gFrmプリント範囲.txt年月日To.Text), "/", "")) >= 999 Then
+            If CLng(Replace(gFrmプリント範囲.txt年月日From.Text, "/", "")) = 0 And CLng(Replace(gFrmプリント範囲.txt年月日To.Text, "/", "")) >= 999 Then
             Else
                 objForm.gPara基本(35).blnWhereFlag = True  'Where
                 objForm.gPara基本(35).lngFrom = CLng(Replace(gFrmプリント範囲.txt年月日From.Text, "/", ""))

@@ -90,16 +90,12 @@ Partial Public Class mFrmSK5104
     '================================================================
     '   処理名 : 表示実行
     Private Sub sub表示実行()
-        Dim 作成数 As Long = 0
-
         ' ShowDialog blocks until that form closes, so the progress reset below runs only
         ' afterwards.
         gFrmｱｲﾃﾑ別ﾍﾞｽﾄ品番.ShowDialog()
 
-        Dim mF As Frmプリント範囲.mFrmプリント範囲 = gFrmプリント範囲
-        mF.CntFP.mcntFPintPbar(0) = 0
-        mF.CntFP.cntsubFP_Disp(6)
-        mF = Nothing
+        gFrmプリント範囲.CntFP.mcntFPintPbar(0) = 0
+        gFrmプリント範囲.CntFP.cntsubFP_Disp(6)
 
     End Sub
 
@@ -188,7 +184,6 @@ Partial Public Class mFrmSK5104
     ''' non-null default, because CDec of DBNull throws.
     ''' </summary>
     Private Sub subMain_UpDate(ByVal intType As Integer, ByVal RowFind As DataRow, ByVal dROW As DataRow)
-        Dim working(0) As Object
         Select Case intType
             Case 1
                 RowFind("Z_KOSU") = CDec(RowFind("Z_KOSU")) + CDec(dROW("TOT1_KOSU"))
@@ -346,12 +341,10 @@ Partial Public Class mFrmSK5104
     End Sub
     Private Sub subhinban_UpDate(ByVal RowFind As DataRow, ByVal dROW As DataRow)
         Dim intSSDATE As Integer
-        Dim intESDATE As Integer
         Dim int売上S As Integer
 
-        ' SSDATE and ESDATE must not be DBNull in gdtbHINBAN, because CInt of DBNull throws.
+        ' SSDATE must not be DBNull in gdtbHINBAN, because CInt of DBNull throws.
         intSSDATE = CInt(RowFind("SSDATE"))
-        intESDATE = CInt(RowFind("ESDATE"))
         int売上S = CInt(dROW("TENPOJAN_UKEI_S"))
         ' Keeps the smallest nonzero value, with 0 meaning unset. For example, 0 then 20 gives 20,
         ' then 15 gives 15, and a later 25 or 0 is ignored.

@@ -875,12 +875,12 @@ Namespace GrapeCity.Win.ElTabelle
             End Using
             Dim v As Object = Nothing
             If tc.Key = "" OrElse Not row.mValues.TryGetValue(tc.Key, v) OrElse v Is Nothing OrElse IsDBNull(v) Then Return
-            Dim num As Boolean = TypeOf v Is Decimal OrElse TypeOf v Is Double OrElse TypeOf v Is Single OrElse TypeOf v Is Integer OrElse TypeOf v Is Long OrElse TypeOf v Is Short
-            Dim s As String = If(num AndAlso tc.Editor IsNot Nothing AndAlso tc.Editor.Format <> "",
+            Dim isNumber As Boolean = TypeOf v Is Decimal OrElse TypeOf v Is Double OrElse TypeOf v Is Single OrElse TypeOf v Is Integer OrElse TypeOf v Is Long OrElse TypeOf v Is Short
+            Dim s As String = If(isNumber AndAlso tc.Editor IsNot Nothing AndAlso tc.Editor.Format <> "",
                                  DirectCast(v, IFormattable).ToString(tc.Editor.Format, Nothing), v.ToString())
             Dim fore As Color = If(tc.Enabled, SystemColors.WindowText, tc.DisabledForeColor)
             TextRenderer.DrawText(g, s, If(tc.Font, Font), Rectangle.Inflate(rc, -3, 0), fore,
-                                  If(num, TextFormatFlags.Right, TextFormatFlags.Left) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix)
+                                  If(isNumber, TextFormatFlags.Right, TextFormatFlags.Left) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix)
         End Sub
 
         Private Shared Sub DrawBox(ByVal g As Graphics, ByVal rc As Rectangle, ByVal back As Color)
