@@ -310,13 +310,13 @@ Public Class Frm店舗SKU分析
         ' The row colours come after, because the rows exist only once this fill is done.
         Call subMrs明細_Date_set()
 
-        Mrs明細.MRows(0).BackColor = Color.PaleGreen
+        mrs明細.MRows(0).BackColor = Color.PaleGreen
 
         ' Sheet row i is store row i of gdtb店TENPO, because gdtb店明細 holds one row per store in the
         ' same order. Row 0 is the total and is coloured above.
         For i As Integer = 1 To gdtb店TENPO.Rows.Count - 1
             If CInt(gdtb店TENPO.Rows(i)!BUKACD) = 1 Then
-                Mrs明細.MRows(i).BackColor = Color.Cyan
+                mrs明細.MRows(i).BackColor = Color.Cyan
             End If
         Next
 
@@ -502,16 +502,16 @@ Public Class Frm店舗SKU分析
         Dim strCOL3 As String
 
 
-        Mrs明細.Clear()
-        Mrs明細.MaxMRows = 0
+        mrs明細.Clear()
+        mrs明細.MaxMRows = 0
 
 
         '(行,列)
-        Mrs明細.AllowUserToAddMRows = True
+        mrs明細.AllowUserToAddMRows = True
 
         For i = 0 To gdtb店明細.Rows.Count - 1
             dtr = gdtb店明細.Rows(i)
-            Mrs明細(i, "TITLE").Value = CStr(dtr!TITLE)
+            mrs明細(i, "TITLE").Value = CStr(dtr!TITLE)
 
             ' j starts at 0, so the sheet must carry cells keyed U_00, S_00 and Z_00 as well as
             ' those added in subMrs明細_Init.
@@ -520,14 +520,14 @@ Public Class Frm店舗SKU分析
                 strCOL2 = "S_" & Format(j, "00")
                 strCOL3 = "Z_" & Format(j, "00")
 
-                Mrs明細(i, strCOL1).Value = CDec(dtr(strCOL1))
-                Mrs明細(i, strCOL2).Value = CDec(dtr(strCOL2))
-                Mrs明細(i, strCOL3).Value = CDec(dtr(strCOL3))
+                mrs明細(i, strCOL1).Value = CDec(dtr(strCOL1))
+                mrs明細(i, strCOL2).Value = CDec(dtr(strCOL2))
+                mrs明細(i, strCOL3).Value = CDec(dtr(strCOL3))
             Next
 
         Next
 
-        Mrs明細.AllowUserToAddMRows = False
+        mrs明細.AllowUserToAddMRows = False
 
     End Sub
 
@@ -743,7 +743,7 @@ Public Class Frm店舗SKU分析
         End With
 
 
-        Mrs明細.Template = mobjTemplate
+        mrs明細.Template = mobjTemplate
 
         ' The colour row is hidden when mintColor_Co is 0, so merging it is skipped.
         If mintColor_Co <> 0 Then
@@ -754,13 +754,13 @@ Public Class Frm店舗SKU分析
     End Sub
 
     Private Sub subCOLOR_Marge_Syori()
-        Dim subKEY_No As Integer
-        Dim newint As Integer
+        Dim intStartCol As Integer
+        Dim intEndCol As Integer
         Dim intCOLOR_CODE As Integer
         Dim i As Integer
         Dim dtr As DataRow
 
-        subKEY_No = 4
+        intStartCol = 4
 
         mobjTemplate = Me.mrs明細.Template
 
@@ -781,10 +781,10 @@ Public Class Frm店舗SKU分析
                         ' colour equals the previous pair's colour, the colour header is merged
                         ' from the start of the run up to here. Example: colours A, A, B merge
                         ' columns 4 to 9 for A, and B starts a new run at column 10.
-                        newint = (i * 3) + 6
-                        .ColumnHeaders.Merge(New GrapeCity.Win.ElTabelle.TRange(subKEY_No, 0, newint, 0))
+                        intEndCol = (i * 3) + 6
+                        .ColumnHeaders.Merge(New GrapeCity.Win.ElTabelle.TRange(intStartCol, 0, intEndCol, 0))
                     Else
-                        subKEY_No = (i * 3) + 4
+                        intStartCol = (i * 3) + 4
                     End If
 
                 End If
@@ -794,7 +794,7 @@ Public Class Frm店舗SKU分析
 
 
         End With
-        Mrs明細.Template = mobjTemplate
+        mrs明細.Template = mobjTemplate
 
 
     End Sub

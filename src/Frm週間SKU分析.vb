@@ -50,8 +50,8 @@ Public Class Frm週間SKU分析
         Me.Text = gstrPGMID & " " & gHeaderTitle
         CntHP.mcntHP_Init()
         CntHP.mcntHP_NAME(0) = gHeaderTitle
-        For LinI As Integer = 1 To 9
-            CntHP.mcntHP_NAME(LinI) = gFrmプリント範囲.CntHP.mcntHP_NAME(LinI)
+        For LintI As Integer = 1 To 9
+            CntHP.mcntHP_NAME(LintI) = gFrmプリント範囲.CntHP.mcntHP_NAME(LintI)
         Next
         CntHP.mcntHP_Disp()
 

@@ -197,7 +197,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                             CntFP.mcntFPstrMsg = .mstrMsg_1
                         End If
                     End With
-                    CntFP.cntsubFP_Disp(F印刷)
+                    CntFP.cntsubFP_Disp(5)
                     ' Refresh paints the "printing" message now, because the modal ShowDialog that
                     ' follows blocks the message loop until printing ends.
                     CntFP.Refresh()
@@ -211,7 +211,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                             CntFP.mcntFPstrMsg = .mstrMsg_1
                         End If
                     End With
-                    CntFP.cntsubFP_Disp(F印刷)
+                    CntFP.cntsubFP_Disp(5)
                     CntFP.Refresh()
                 End If
 
@@ -225,7 +225,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                             CntFP.mcntFPstrMsg = .mstrMsg_1
                         End If
                     End With
-                    CntFP.cntsubFP_Disp(F印刷)
+                    CntFP.cntsubFP_Disp(5)
 
                     ' Printing runs only when the save dialog returned status 0, meaning a file
                     ' path was chosen. A missing name, a cancel or an error shows a footer message
@@ -238,7 +238,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                     End If
                 Else
                     CntFP.mcntFPstrMsg = ""
-                    CntFP.cntsubFP_Disp(F印刷)
+                    CntFP.cntsubFP_Disp(5)
                 End If
 
 
@@ -250,7 +250,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                     Call subCSVアイテム書出処理()
                 Else
                     CntFP.mcntFPstrMsg = ""
-                    CntFP.cntsubFP_Disp(F印刷)
+                    CntFP.cntsubFP_Disp(5)
                 End If
 
         End Select
@@ -532,7 +532,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                 CntFP.mcntFPstrMsg = .mstrMsg_1
             End If
         End With
-        CntFP.cntsubFP_Disp(F印刷)
+        CntFP.cntsubFP_Disp(5)
 
         With gobjCommDB
             .mstrCSV_Write_Title = strPrintTitle & "ＣＳＶ書出し" '呼び出し元タイトル名
@@ -558,7 +558,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                                 CntFP.mcntFPstrMsg = .mstrMsg_1
                             End If
                         End With
-                        CntFP.cntsubFP_Disp(F印刷)
+                        CntFP.cntsubFP_Disp(5)
                         'ファイルパスの保存
                         gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path '書出し先ファイルパス
                     Else
@@ -568,7 +568,7 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                                 CntFP.mcntFPstrMsg = .mstrMsg_1
                             End If
                         End With
-                        CntFP.cntsubFP_Disp(F印刷)
+                        CntFP.cntsubFP_Disp(5)
                     End If
                 End If
             Case 1                                    'ファイル名入力な'
@@ -577,21 +577,21 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
             Case 2                                   'キャンセル'
                 With gobjCommDB
                     If .FncGET_MSG(22, 22) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
             Case Else                                   '書き込みエラー'
                 With gobjCommDB
                     If .FncGET_MSG(20, 20) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
         End Select
 
     End Sub
@@ -910,28 +910,28 @@ Public Class Frmｱｲﾃﾑ別ﾍﾞｽﾄ品番
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
             Case 1                                    'ファイル名入力な'
                 With gobjCommDB
                     If .FncGET_MSG(21, 21) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
             Case 2                                   'キャンセル'
                 With gobjCommDB
                     If .FncGET_MSG(23, 23) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
             Case Else                                   '書き込みエラー'
                 With gobjCommDB
                     If .FncGET_MSG(20, 20) = True Then
                         CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                CntFP.cntsubFP_Disp(F印刷)
+                CntFP.cntsubFP_Disp(5)
         End Select
 
         Return intCSV_Write_Status

@@ -279,7 +279,7 @@ Partial Public Class mFrmSK5104
     Private Function Fncデータ取得実行() As Boolean
         Dim mstrSort As String = ""
         Dim mdtwork As DataTable
-        Dim mRow況 As DataView
+        Dim dtbView As DataView
         Dim changeRow As DataRowView
         Dim mintCnt As Integer
         Dim drow As DataRow
@@ -546,11 +546,11 @@ Partial Public Class mFrmSK5104
 
                 '並び替え データビューオブジェクトの生成
 
-                mRow況 = gdtbMain.DefaultView
+                dtbView = gdtbMain.DefaultView
                 mdtwork = gdtbMain.Clone
-                mRow況.Sort = mstrSort
+                dtbView.Sort = mstrSort
 
-                For Each changeRow In mRow況
+                For Each changeRow In dtbView
                     mdtwork.ImportRow(changeRow.Row)
                 Next
 

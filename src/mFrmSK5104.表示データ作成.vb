@@ -48,7 +48,7 @@ Partial Public Class mFrmSK5104
 		Dim RowMain As DataRow
 		Dim RowAdd As DataRow
 		Dim dt過日 As Date
-		Dim dt翌日 As Date
+		Dim dt基準日 As Date
 
 		gdtb品番.Clear()
 		gdtb品番_Total.Clear()
@@ -136,10 +136,10 @@ Partial Public Class mFrmSK5104
 				' The date must be an eight-digit yyyyMMdd number, because the "0000/00/00" format
 				' inserts the slashes before CDate parses it.
 				dt過日 = CDate(Format(CInt(RowMain("SSDATE")), "0000/00/00"))
-				dt翌日 = CDate(Format((CInt(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))), "0000/00/00"))
+				dt基準日 = CDate(Format((CInt(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))), "0000/00/00"))
 				' Abs makes the order of the two dates irrelevant, and +1 counts both end days.
 				' The same day gives 1.
-				RowAdd("在庫日数") = Math.Abs(DateDiff(DateInterval.DayOfYear, dt過日, dt翌日, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)) + 1
+				RowAdd("在庫日数") = Math.Abs(DateDiff(DateInterval.DayOfYear, dt過日, dt基準日, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)) + 1
 
 			End If
 			If CInt(RowMain("U_UKEI")) <= 0 Or CInt(RowMain("U_UNEBIK")) <= 0 Then

@@ -536,7 +536,7 @@ Partial Public Class mFrmSK5104
         Dim intBUMON_WK As Integer
         Dim intWork As Integer
         Dim intI As Integer
-        Dim intLANK As Integer
+        Dim intBUMON As Integer
         Dim intLANK_WK As Integer
         Dim drMAIN As DataRow
         Dim dtsort As String
@@ -545,7 +545,7 @@ Partial Public Class mFrmSK5104
         intWork = gdtbMain.Rows.Count - 1
 
 
-        intLANK = 0
+        intBUMON = 0
 
         dtsort = ""
         ' gintRbn1_Type 1 sorts descending and 2 or 3 ascending. gintRbn3_Type 1 puts the amount
@@ -586,11 +586,11 @@ Partial Public Class mFrmSK5104
         For intI = 0 To intWork
             drMAIN = gdtbMain.Rows(intI)
 
-            intLANK = drMAIN.Item("BUMON")
-            If intLANK = intBUMON_WK Then
+            intBUMON = drMAIN.Item("BUMON")
+            If intBUMON = intBUMON_WK Then
                 intLANK_WK = intLANK_WK + 1
             Else
-                intBUMON_WK = intLANK
+                intBUMON_WK = intBUMON
                 intLANK_WK = 1
             End If
             drMAIN.Item("U_LANK") = intLANK_WK

@@ -104,41 +104,41 @@ Partial Public Class mFrmSK5104
         Dim dROW As DataRow
         Dim i As Integer
         Dim j As Integer
-        Dim ff As Frm集計明細.mFrm集計明細 = gFrm集計明細
+        Dim objForm As Frm集計明細.mFrm集計明細 = gFrm集計明細
 
         Select Case intType
             Case 1
-                j = ff.gudtOutTable_1.Rows.Count()
+                j = objForm.gudtOutTable_1.Rows.Count()
                 For i = 0 To j - 1
-                    dROW = ff.gudtOutTable_1.Rows(i)
+                    dROW = objForm.gudtOutTable_1.Rows(i)
                     Call subRowData_Syori(intType, dROW)
                     Call subRowData_Syori_色別(intType, dROW)
                     Call subRowData_Syori_店別(intType, dROW)
                 Next
             Case 2, 9
-                j = ff.gudtOutTable_1.Rows.Count()
+                j = objForm.gudtOutTable_1.Rows.Count()
                 For i = 0 To j - 1
-                    dROW = ff.gudtOutTable_1.Rows(i)
+                    dROW = objForm.gudtOutTable_1.Rows(i)
                     Call subRowData_Syori(intType, dROW)
                 Next
             Case 3
-                j = ff.gudtOutTable_1.Rows.Count()
+                j = objForm.gudtOutTable_1.Rows.Count()
                 For i = 0 To j - 1
-                    dROW = ff.gudtOutTable_1.Rows(i)
+                    dROW = objForm.gudtOutTable_1.Rows(i)
                     Call subRowData_Syori_店別(intType, dROW)
                 Next
 
             Case 10, 11, 12, 13, 14
-                j = ff.gudtOutTable_1.Rows.Count()
+                j = objForm.gudtOutTable_1.Rows.Count()
                 For i = 0 To j - 1
-                    dROW = ff.gudtOutTable_1.Rows(i)
+                    dROW = objForm.gudtOutTable_1.Rows(i)
                     Call subRowData_Syori_色別(intType, dROW)
                 Next
 
         End Select
 
 
-        ff = Nothing
+        objForm = Nothing
     End Sub
 
     ''' <summary>
